@@ -1,7 +1,7 @@
 Imports System.IO
 Imports C1.Win.C1FlexGrid
 
-Friend Class App
+Public Class App
 #Region " Properties "
     ' 응용프로그램 기본경로
     Public Shared ReadOnly Property Path As String

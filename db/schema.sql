@@ -1,0 +1,1 @@
+-- PostgreSQL schema of the programs' database: tables, compatibility objects and seed rows.
