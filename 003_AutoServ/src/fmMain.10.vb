@@ -153,6 +153,7 @@ ErrHand:
         '---
         Dim voLineData
         Dim vValues
+        Dim vMsg As String
 
         On Error GoTo ErrHand
 

@@ -199,6 +199,10 @@ ErrHand:
 
 #End Region
 
+    Private Sub fmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        initForm()
+    End Sub
+
     Private Sub initForm()
         On Error GoTo ErrHand
         Dim loAddr As IPHostEntry
