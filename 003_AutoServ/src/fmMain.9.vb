@@ -16,6 +16,71 @@ Partial Public Class fmMain
             ErrorSave("TimerStart", "")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Polls once per second and runs the service's work every miSendTime seconds (INI SendTime),
+    ''' only after cmdExec's registration check passed. The timer is stopped while the work runs and
+    ''' goes on afterwards unless Stop was pressed meanwhile (Stop shows cmdExec again).
+    ''' </summary>
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        On Error GoTo L1
+        miTimerCnt = miTimerCnt + 1
+        If miTimerCnt < miSendTime Then Exit Sub
+        miTimerCnt = 0
+        If Not mbLicenseCheck Then Exit Sub
+
+        Timer1.Enabled = False
+        DoTimerWork()
+        If Not cmdExec.Visible Then Timer1.Enabled = True
+        Exit Sub
+L1:
+        ErrorSave("Timer1_Tick", "")
+        Resume Next
+    End Sub
+
+    ''' <summary>
+    ''' One round of the service: the real-time backup, the status page, the mail folder and the AQ
+    ''' uploads; and when the POS has moved to a new business date (parameter OPDate), the closing
+    ''' work for the date it closed: its DD files (kept in the pending list until they are sent), the
+    ''' Reg and invoice files, the cloud reports and the report mail.
+    ''' </summary>
+    Friend Sub DoTimerWork()
+        On Error GoTo L1
+        Dim lsOPDate As String = ""
+        Dim lsClosed As String
+
+        If Not CheckConnection(goFC) Then GoTo L0
+
+        DoRTBackup()
+        DoDCFile(False)
+        AutoEMailService()
+        If msUploadAQDir <> "" Then uploadHtml2AQ()
+        uploadPDF2AQ()
+
+        If Not goFC.GetParamValue("OPDate", lsOPDate) OrElse lsOPDate = "" OrElse lsOPDate = gOPDate Then GoTo L0
+        lsClosed = gOPDate
+        gOPDate = lsOPDate
+        writeFG(_T("POS營業日期", ""), gOPDate)
+
+        AddToBackupDate(lsClosed)
+        If FTPDailyUp_DDFile(lsClosed) Then
+            DelToBackupDate(fgToBackupDate.Rows - 1)
+            SaveSetting(App.EXEName, "FTPDailyUp", "LastSend", lsClosed)
+            RT_TXN_Clear()
+        End If
+        FTPDailyUp_RegInvE()
+        GenDailyHtmlFile(lsClosed)
+        FTPDailyHtmlUp()
+        SendDailyReport(lsClosed)
+L0:
+        On Error Resume Next
+        Exit Sub
+L1:
+        ErrorSave("DoTimerWork", "")
+        GoTo L0
+        Resume Next
+    End Sub
+
     Public Sub NotifyEventHandler(ByVal psMessage As String)
         mMsgList.Add(psMessage)
     End Sub

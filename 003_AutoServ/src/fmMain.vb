@@ -25,6 +25,7 @@ Partial Public Class fmMain
     Dim msCheckInvFix As String                      '檢查或清除3DES檔案，YorN
     Dim mMsgList As List(Of String)                  '用來送出訊息的handle
     Dim miSendTime As Integer                        '兩次寄mail之間的時間隔
+    Dim miTimerCnt As Integer                        'Timer1 計秒, 到 miSendTime 執行一次
     Dim msPortNo As String                           '連線使用的port，單一
     Dim msUTF8MODE As String                         '文字編碼模式，Y=utf-8, N=Big5
 #Region "Server"
