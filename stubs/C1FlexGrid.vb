@@ -183,6 +183,7 @@ Namespace C1.Win.C1FlexGrid.Classic
             End With
             Controls.Add(mvGrid)
             Cols = 10
+            Rows = 1
         End Sub
 
 #Region "Designer settings"
@@ -315,6 +316,7 @@ Namespace C1.Win.C1FlexGrid.Classic
                         mvGrid.Rows.Add(value - liOld)
                         mpStyleRows(liOld)
                     Else
+                        mvGrid.CurrentCell = Nothing
                         Do While mvGrid.RowCount > value
                             mvGrid.Rows.RemoveAt(mvGrid.RowCount - 1)
                         Loop
@@ -324,6 +326,7 @@ Namespace C1.Win.C1FlexGrid.Classic
                     mvSync = False
                 End Try
                 mpKeepCursor()
+                mpShowCursor()
             End Set
         End Property
 
@@ -583,12 +586,14 @@ Namespace C1.Win.C1FlexGrid.Classic
         Public Sub RemoveItem(ByVal row As Integer)
             mvSync = True
             Try
+                mvGrid.CurrentCell = Nothing
                 mvGrid.Rows.RemoveAt(row)
                 If mvFixedRows > mvGrid.RowCount Then mvFixedRows = mvGrid.RowCount
             Finally
                 mvSync = False
             End Try
             mpKeepCursor()
+            mpShowCursor()
         End Sub
 
         ''' <summary>First row from startRow whose cell in col matches item, or -1.</summary>
@@ -876,15 +881,10 @@ Namespace C1.Win.C1FlexGrid.Classic
             End If
         End Sub
 
-        Private Sub mvGrid_CellParsing(sender As Object, e As DataGridViewCellParsingEventArgs) Handles mvGrid.CellParsing
-            If Not mvCommit Then Exit Sub
-            e.Value = mvEditText
-            e.ParsingApplied = True
-        End Sub
-
         Private Sub mvGrid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles mvGrid.CellEndEdit
             If Not mvCommit Then Exit Sub
             mvCommit = False
+            mvGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = mvEditText
             RaiseEvent AfterEdit(Me, New RowColEventArgs(e.RowIndex, e.ColumnIndex))
         End Sub
 

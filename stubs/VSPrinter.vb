@@ -3,7 +3,6 @@
 ' EndDoc, writes it as HTML to ExportFile when that is set. Paper is a device it does not drive:
 ' Device only names the printer and PrintDoc prints nothing.
 Imports System.IO
-Imports System.Net
 Imports System.Text
 
 Namespace VSPrinter8Lib
@@ -146,8 +145,9 @@ Namespace VSPrinter8Lib
         End Property
 
         ''' <summary>
-        ''' Adds the header and body rows as a table at CurrentY, or, with append, below the previous
-        ''' table. A shade that is a Color fills the header or body cells. Cells beyond the format are dropped.
+        ''' Adds the header and body rows as a new table at CurrentY or, with append, adds the body rows
+        ''' to the previous table (whose header would only repeat on a new page). A shade that is a
+        ''' Color fills the header or body cells. Cells beyond the format are dropped.
         ''' </summary>
         Public Sub AddTable(ByVal format As String, ByVal header As String, ByVal body As String,
                             Optional ByVal headerShade As Object = Nothing, Optional ByVal bodyShade As Object = Nothing,
@@ -156,7 +156,8 @@ Namespace VSPrinter8Lib
             Dim lcCell As Char = If(TableSep.Length > 0, TableSep(0), "|"c)
             Dim lcRow As Char = If(TableSep.Length > 1, TableSep(1), ";"c)
             Dim lvTable As DocItem = If(mvItems.Count > 0, mvItems(mvItems.Count - 1), Nothing)
-            If Not append OrElse lvTable Is Nothing OrElse Not lvTable.IsTable Then
+            Dim lvNew As Boolean = Not append OrElse lvTable Is Nothing OrElse Not lvTable.IsTable
+            If lvNew Then
                 CurrentY += SpaceBefore
                 lvTable = mfNewItem()
                 lvTable.IsTable = True
@@ -168,7 +169,7 @@ Namespace VSPrinter8Lib
                 Next
                 mvItems.Add(lvTable)
             End If
-            mpAddRows(lvTable, header, True, headerShade, lcCell, lcRow)
+            If lvNew Then mpAddRows(lvTable, header, True, headerShade, lcCell, lcRow)
             mpAddRows(lvTable, body, False, bodyShade, lcCell, lcRow)
             CurrentY = lvTable.Y + lvTable.Height
         End Sub
@@ -208,11 +209,11 @@ Namespace VSPrinter8Lib
         Private Function mfHtml() As String
             Dim lvSB As New StringBuilder
             lvSB.AppendLine("<!DOCTYPE html>")
-            lvSB.AppendLine("<html><head><meta charset=""utf-8""><title>" & WebUtility.HtmlEncode(DocName) & "</title></head><body>")
+            lvSB.AppendLine("<html><head><meta charset=""utf-8""><title>" & mfEncode(DocName) & "</title></head><body>")
             For Each lvItem In mvItems
                 Dim lsFont As String = String.Format("font-family:'{0}';font-size:{1}pt;font-weight:{2}", lvItem.FontName, lvItem.FontSize, If(lvItem.FontBold, "bold", "normal"))
                 If Not lvItem.IsTable Then
-                    Dim lsText As String = WebUtility.HtmlEncode(lvItem.Text).Replace(vbCrLf, "<br>").Replace(vbLf, "<br>")
+                    Dim lsText As String = mfEncode(lvItem.Text).Replace(vbCrLf, "<br>").Replace(vbLf, "<br>")
                     lvSB.AppendFormat("<p style=""margin:0;text-align:{0};{1}"">{2}</p>", mfCss(mfHAlign(lvItem.Align)), lsFont, If(lsText = "", "&nbsp;", lsText)).AppendLine()
                     Continue For
                 End If
@@ -225,7 +226,7 @@ Namespace VSPrinter8Lib
                         Dim lsCell As String = If(lc < lvItem.Rows(lr).Length, lvItem.Rows(lr)(lc), "")
                         Dim lsStyle As String = String.Format("width:{0}px;text-align:{1}", mfPx(lvItem.ColWidths(lc)), mfCss(mfCellAlign(lvItem.ColAligns(lc))))
                         If Not lvItem.RowShade(lr).IsEmpty Then lsStyle &= ";background:" & ColorTranslator.ToHtml(lvItem.RowShade(lr))
-                        lvSB.AppendFormat("<{0} style=""{1}"">{2}</{0}>", lsTag, lsStyle, WebUtility.HtmlEncode(If(lsCell, "")))
+                        lvSB.AppendFormat("<{0} style=""{1}"">{2}</{0}>", lsTag, lsStyle, mfEncode(If(lsCell, "")))
                     Next
                     lvSB.AppendLine("</tr>")
                 Next
@@ -233,6 +234,11 @@ Namespace VSPrinter8Lib
             Next
             lvSB.AppendLine("</body></html>")
             Return lvSB.ToString()
+        End Function
+
+        ''' <summary>Escapes the HTML characters; other text is written as it is (UTF-8).</summary>
+        Private Shared Function mfEncode(ByVal ps As String) As String
+            Return (ps & "").Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;")
         End Function
 
         Private Shared Function mfCss(ByVal pv As HorizontalAlignment) As String
