@@ -20,12 +20,12 @@ Namespace bkLib
 
         ''' <summary>Logs in; False when the host does not answer or refuses the login.</summary>
         Public Function Open() As Boolean
-            Return Try(WebRequestMethods.Ftp.PrintWorkingDirectory, "")
+            Return Ask(WebRequestMethods.Ftp.PrintWorkingDirectory, "")
         End Function
 
         ''' <summary>True when folder psDir exists (can be listed).</summary>
         Public Function ChDir(ByVal psDir As String) As Boolean
-            Return Try(WebRequestMethods.Ftp.ListDirectory, psDir & "/")
+            Return Ask(WebRequestMethods.Ftp.ListDirectory, psDir & "/")
         End Function
 
         ''' <summary>Creates folder psDir with the folders above it that are missing; True when it exists afterwards.</summary>
@@ -33,7 +33,7 @@ Namespace bkLib
             Dim ls As String = ""
             For Each lsPart As String In psDir.Split("/\".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
                 ls &= "/" & lsPart
-                If Not ChDir(ls) Then Try(WebRequestMethods.Ftp.MakeDirectory, ls)
+                If Not ChDir(ls) Then Ask(WebRequestMethods.Ftp.MakeDirectory, ls)
             Next
             Return ChDir(psDir)
         End Function
@@ -41,7 +41,7 @@ Namespace bkLib
         Public Sub Close()
         End Sub
 
-        Private Function [Try](ByVal psMethod As String, ByVal psPath As String) As Boolean
+        Private Function Ask(ByVal psMethod As String, ByVal psPath As String) As Boolean
             Try
                 Using lo As WebResponse = Request(mvHost, mvUser, mvPwd, psPath, psMethod).GetResponse()
                 End Using
