@@ -46,7 +46,7 @@ Namespace bkLib
         End Sub
 
         ''' <summary>The database kind named by a connection string.</summary>
-        Public Shared Function KindOf(ByVal psCntStr As String) As AP303.DBType
+        Private Shared Function KindOf(ByVal psCntStr As String) As AP303.DBType
             Dim lsProv As String = CntValue(psCntStr, "Provider").ToUpperInvariant()
             If lsProv.StartsWith("SQLOLEDB") OrElse lsProv.StartsWith("SQLNCLI") OrElse lsProv.StartsWith("MSOLEDBSQL") Then Return AP303.DBType.MSSQL
             If lsProv.StartsWith("MICROSOFT.JET.OLEDB") OrElse lsProv.StartsWith("MICROSOFT.ACE.OLEDB") Then Return AP303.DBType.Access

@@ -111,8 +111,8 @@ Namespace fpsGlobal
         ''' leading column. False when the file cannot be written.
         ''' </summary>
         Public Function DailyTXNbackup(ByVal pvOPDate As Object, ByVal psFile As String) As Boolean
-            Dim lsDate As String = goFC.QuotDate(pvOPDate)
             Try
+                Dim lvDate As Object = FitsConnection.ToDate(pvOPDate)
                 Using lw As New StreamWriter(psFile, False, Encoding.Default)
                     For Each lsSec As String In {"OCHECK opdate", "ORDERH opdate", "ORDERI opdate", "INVOICE opdate", "INVE opdate",
                                                  "M_CHECK opdate", "M_SLIP slipdate", "VCARDLOG txndate", "MATIO opdate",
@@ -128,7 +128,7 @@ Namespace fpsGlobal
                             lrs.MoveNext()
                         Loop
                         lrs = goFC.ExecParams("SELECT " & String.Join(", ", lsCols) & " FROM " & lsTable &
-                                              " WHERE " & lsSec.Split(" "c)(1) & " = " & lsDate & " ORDER BY rno", StoreID())
+                                              " WHERE " & lsSec.Split(" "c)(1) & " = @p1 ORDER BY rno", StoreID(), lvDate)
                         If Not lrs.EOF Then SaveDDTable("TABLECSV_" & lsTable, lrs, lw)
                     Next
                 End Using

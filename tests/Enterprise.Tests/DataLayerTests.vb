@@ -139,12 +139,15 @@ L1:
 
     <Fact>
     Public Sub GivenSqlServerForms_RunOnPostgres()
-        Dim rs As FitsRS = goFC.Execute("SELECT 'S' + CodeType AS CheckNo, month(date '2026-03-05') AS m, day(date '2026-03-05') AS d," &
-                                        " len('ab  ') AS l FROM xxCode WHERE codetype = 'SuppID' AND upper(CodeType) = 'SUPPID'")
-        Assert.Equal("SSUPPID", rs("checkno").ToUpperInvariant())
+        Dim lsTag As String = UniqueTag("Supp")
+        goFC.Execute("INSERT INTO xxcode (codetype, code) VALUES ('" & lsTag.ToUpperInvariant() & "', 'a01')")
+        Dim rs As FitsRS = goFC.Execute("SELECT 'S' + Code AS CheckNo, month(date '2026-03-05') AS m, day(date '2026-03-05') AS d," &
+                                        " len('ab  ') AS l FROM xxCode WHERE codetype = '" & lsTag & "' AND Code = 'A01'")
+        Assert.Equal("Sa01", rs("checkno"))
         Assert.Equal("3", rs("M"))
         Assert.Equal("5", rs("D"))
         Assert.Equal("2", rs("L"))
+        goFC.Execute("DELETE FROM xxcode WHERE codetype = '" & lsTag & "'")
 
         ' 004's schema check on every start: what the schema already has fails as it does on SQL
         ' Server; the rest runs.
@@ -186,15 +189,15 @@ L1:
     End Sub
 
     <Theory>
-    <InlineData("Host=127.0.0.1;Port=5432;Database=x;Username=u;Password=p", AP303.DBType.Postgres)>
+    <InlineData("Host=127.0.0.1;Port=5432;Database=nosuchdb;Username=nosuchuser;Password=p;Timeout=3", AP303.DBType.Postgres)>
     <InlineData("Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=BK3;Data Source=(local)", AP303.DBType.MSSQL)>
     <InlineData("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=nosuchdir\MenuExt.mdb;Persist Security Info=False", AP303.DBType.Access)>
     Public Sub Dscp_ComesFromTheConnectionString(ByVal psCntStr As String, ByVal piKind As AP303.DBType)
-        Assert.Equal(piKind, FitsConnection.KindOf(psCntStr))
+        Assert.Equal(piKind, New FitsConnection(psCntStr).Dscp)
     End Sub
 
     <Fact>
-    Public Sub AccessFile_OpensThroughTheStandInEngine_ADamagedOneDoesNot()
+    Public Sub JetFile_OpensWhenSound_NotWhenDamaged()
         Dim lsDir As String = Path.Combine(Path.GetTempPath(), UniqueTag())
         Directory.CreateDirectory(lsDir)
         Try
