@@ -22,7 +22,7 @@ Namespace bkLib
             If poGrid.Rows < 1 Then poGrid.Rows = 1
             For i As Integer = 0 To lsCap.Length - 1
                 Dim ls As String = lsCap(i)
-                Dim liAlign As Integer = "<^>".IndexOf(Left(ls, 1))
+                Dim liAlign As Integer = If(ls = "", -1, "<^>".IndexOf(ls(0)))
                 If liAlign >= 0 Then
                     ls = ls.Substring(1)
                     Dim lv As AlignmentSettings = {AlignmentSettings.flexAlignLeftCenter, AlignmentSettings.flexAlignCenterCenter,

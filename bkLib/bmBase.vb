@@ -648,9 +648,8 @@ Namespace bkLib
                                     ByVal psAttachFile As String, ByVal pbFlag As Boolean) As Boolean
             Try
                 Dim lsFrom As String = getIni("MailFrom")
-                Using loMail As New Net.Mail.MailMessage(New Net.Mail.MailAddress(If(lsFrom = "", "ap7@localhost", lsFrom)), Nothing) With {
+                Using loMail As New Net.Mail.MailMessage With {.From = New Net.Mail.MailAddress(If(lsFrom = "", "ap7@localhost", lsFrom)),
                         .Subject = psSubject, .Body = psBody, .SubjectEncoding = Encoding.UTF8, .BodyEncoding = Encoding.UTF8}
-                    loMail.To.Clear()
                     For Each ls As String In psTo.Split(";,".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
                         If ls.Trim() <> "" Then loMail.To.Add(ls.Trim())
                     Next

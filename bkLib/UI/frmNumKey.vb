@@ -18,8 +18,9 @@ Public Class frmNumKey
         Me.ClientSize = New Size(280, 340)
         Me.Controls.AddRange({lblPrompt, txtValue})
         Dim lsKeys As String() = {"7", "8", "9", "4", "5", "6", "1", "2", "3", "0", ".", "-", "←", "C"}
+        Dim lsNames As String() = {"7", "8", "9", "4", "5", "6", "1", "2", "3", "0", "Dot", "Minus", "Back", "Clear"}
         For i As Integer = 0 To lsKeys.Length - 1
-            Dim lo As New Button With {.Name = "cmdKey" & i, .Text = lsKeys(i), .Size = New Size(60, 44),
+            Dim lo As New Button With {.Name = "cmdKey" & lsNames(i), .Text = lsKeys(i), .Size = New Size(60, 44),
                                        .Location = New Point(12 + (i Mod 4) * 65, 76 + (i \ 4) * 50)}
             AddHandler lo.Click, AddressOf cmdKey_Click
             Me.Controls.Add(lo)
