@@ -293,6 +293,12 @@ Namespace C1.Win.C1FlexGrid.Classic
             End Set
         End Property
 
+        ''' <summary>Focus() on the grid puts the focus in its cells.</summary>
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            mvGrid.Focus()
+        End Sub
+
         Protected Overrides Sub OnBackColorChanged(e As EventArgs)
             MyBase.OnBackColorChanged(e)
             mvGrid.DefaultCellStyle.BackColor = BackColor
@@ -963,17 +969,16 @@ Namespace C1.Win.C1FlexGrid.Classic
             Return String.Compare(ls1, ls2, StringComparison.CurrentCulture)
         End Function
 
-        ''' <summary>Fixed rows from piFrom on: frozen, read-only, in the fixed colour; the rest plain.</summary>
+        ''' <summary>Rows from piFrom on: the fixed ones frozen and in the fixed colour, the others plain.</summary>
         Private Sub mpStyleRows(ByVal piFrom As Integer)
             mvSync = True
             Try
-                For lr = 0 To mvGrid.RowCount - 1
+                For lr = piFrom To mvGrid.RowCount - 1
                     Dim lvRow = mvGrid.Rows(lr)
                     Dim lvFixed As Boolean = lr < mvFixedRows
-                    If lr < piFrom AndAlso Not lvFixed AndAlso Not lvRow.Frozen Then Continue For
+                    If Not lvFixed AndAlso Not lvRow.Frozen Then Continue For
                     lvRow.Frozen = lvFixed
                     lvRow.DefaultCellStyle.BackColor = If(lvFixed, mvBackColorFixed, Color.Empty)
-                    If lr >= piFrom Then lvRow.Height = mvGrid.RowTemplate.Height
                 Next
             Finally
                 mvSync = False
