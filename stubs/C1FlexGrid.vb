@@ -805,7 +805,7 @@ Namespace C1.Win.C1FlexGrid.Classic
         End Sub
 
         Private Sub mvGrid_CurrentCellChanged(sender As Object, e As EventArgs) Handles mvGrid.CurrentCellChanged
-            If mvSync OrElse Not mvGrid.Focused OrElse mvGrid.CurrentCell Is Nothing Then Exit Sub
+            If mvSync OrElse mvGrid.CurrentCell Is Nothing Then Exit Sub
             If mvGrid.CurrentCell.RowIndex < mvFixedRows Then Exit Sub
             mpMoveTo(mvGrid.CurrentCell.RowIndex, mvGrid.CurrentCell.ColumnIndex)
         End Sub
@@ -871,6 +871,10 @@ Namespace C1.Win.C1FlexGrid.Classic
         ' The DataGridView's own editing goes through the same three events.
         Private Sub mvGrid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles mvGrid.CellBeginEdit
             mvCommit = False
+            If mvEditable = EditableSettings.flexEDNone OrElse e.RowIndex < mvFixedRows OrElse e.ColumnIndex < mvFixedCols Then
+                e.Cancel = True
+                Exit Sub
+            End If
             mpMoveTo(e.RowIndex, e.ColumnIndex)
             If Not mfBeforeEdit(e.RowIndex, e.ColumnIndex) Then e.Cancel = True
         End Sub
