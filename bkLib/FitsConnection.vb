@@ -301,9 +301,10 @@ Namespace bkLib
             End Try
         End Function
 
-        ''' <summary>Adds a line to the application log xxAPLog.</summary>
+        ''' <summary>Adds a line to the application log xxAPLog, with the user gUserID.</summary>
         Public Sub WriteAPLog(ByVal psProg As String, ByVal psTitle As String, ByVal psMsg As String)
-            ExecParams("INSERT INTO xxaplog (apid, aptitle, apmsg) VALUES (@p0, @p1, @p2)", If(psProg, ""), If(psTitle, ""), If(psMsg, ""))
+            ExecParams("INSERT INTO xxaplog (apid, aptitle, apmsg, userid) VALUES (@p0, @p1, @p2, @p3)",
+                       If(psProg, ""), If(psTitle, ""), If(psMsg, ""), If(gUserID, ""))
         End Sub
 
         ''' <summary>Writes the rows of psSQL to psFile: a header of the field names, then one line a row, tab-separated.</summary>

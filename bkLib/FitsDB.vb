@@ -128,7 +128,7 @@ Namespace fpsGlobal
                             lrs.MoveNext()
                         Loop
                         lrs = goFC.ExecParams("SELECT " & String.Join(", ", lsCols) & " FROM " & lsTable &
-                                              " WHERE " & lsSec.Split(" "c)(1) & " = @p1 ORDER BY rno", StoreID(), lvDate)
+                                              " WHERE " & lsSec.Split(" "c)(1) & " = @p1 ORDER BY rno", gStoreID, lvDate)
                         If Not lrs.EOF Then SaveDDTable("TABLECSV_" & lsTable, lrs, lw)
                     Next
                 End Using
@@ -136,10 +136,6 @@ Namespace fpsGlobal
             Catch ex As Exception
                 Return False
             End Try
-        End Function
-
-        Private Function StoreID() As String
-            Return ""
         End Function
 
     End Module

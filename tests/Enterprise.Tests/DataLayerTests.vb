@@ -252,7 +252,10 @@ L1:
         lo.Qty = 2
         Assert.True(lo.AddNew(goFC))
 
+        Dim lsStoreID As String = bmBK3.gStoreID
+        bmBK3.gStoreID = "S01"
         Assert.True(DailyTXNbackup(lsDate, lsFile))
+        bmBK3.gStoreID = lsStoreID
         Dim lsLines As String() = File.ReadAllLines(lsFile)
         File.Delete(lsFile)
         goFC.Execute("DELETE FROM ocheck WHERE checkno = '" & lsTag & "'")
@@ -263,6 +266,7 @@ L1:
         Assert.StartsWith("S01," & lsDate & ",", lsLines(i + 2))
         i = Array.IndexOf(lsLines, "TABLECSV_MATORDER")
         Assert.StartsWith("storeid,orderdate,", lsLines(i + 1))
+        Assert.StartsWith("S01," & lsDate & ",", lsLines(i + 2))
         Assert.Contains("," & lsTag & ",2,", lsLines(i + 2))
         Assert.Equal(-1, Array.IndexOf(lsLines, "TABLECSV_MATIO"))
     End Sub
