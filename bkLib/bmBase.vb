@@ -475,11 +475,11 @@ Namespace bkLib
 
 #Region " Files and programs "
         Public Function FileExists(ByVal psPath As String) As Boolean
-            Return psPath <> "" AndAlso File.Exists(psPath)
+            Return psPath <> "" AndAlso File.Exists(Path.GetFullPath(psPath))
         End Function
 
         Public Function DirExists(ByVal psPath As String) As Boolean
-            Return psPath <> "" AndAlso Directory.Exists(psPath)
+            Return psPath <> "" AndAlso Directory.Exists(Path.GetFullPath(psPath))
         End Function
 
         ''' <summary>The path ending in psSep (or another path separator).</summary>

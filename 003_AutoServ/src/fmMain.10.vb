@@ -153,7 +153,6 @@ ErrHand:
         '---
         Dim voLineData
         Dim vValues
-        Dim vMsg As String
 
         On Error GoTo ErrHand
 
