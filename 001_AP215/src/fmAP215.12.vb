@@ -128,6 +128,30 @@ ErrorHandler:
         Resume Next
     End Sub
 
+    ''' <summary>
+    ''' A tap on the count column of a material row takes the count from the numeric keypad, then
+    ''' works out the adjustment as an edit of the cell does.
+    ''' </summary>
+    Private Sub fgEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fgEdit.Click
+        On Error GoTo ErrorHandler
+        Dim vEditData As String = ""
+        If fgEdit.Col <> FGCOL_SCQty Then GoTo ExitProc
+        If fgEdit.Row < 1 Or fgEdit.Row > fgEdit.Rows - 1 Then GoTo ExitProc
+        If fgEdit.MouseCol <> FGCOL_SCQty Then GoTo ExitProc
+        If frmNumKey.ShowInput(vEditData, _T("輸入盤點數量", "")) = False Then GoTo ExitProc
+
+        fgEdit(fgEdit.Row, FGCOL_SCQty) = ValFS(vEditData)
+        CalcAdjustQty(fgEdit, fgEdit.Row)
+        mvUpdateFlag = True
+ExitProc:
+        On Error Resume Next
+        Exit Sub
+ErrorHandler:
+        ErrorProc("fgEdit_Click")
+        GoTo ExitProc
+        Resume Next
+    End Sub
+
     Private Sub CalcSCQty(ByVal fgEdit As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal pvRow As Long)
         On Error GoTo ErrorHandler
         Dim MOQty, PurQty, RMCQty, AlterQty, ISQty, NowQty, BookQty, SCAdjQty, InspectQty

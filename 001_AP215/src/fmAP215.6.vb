@@ -4,7 +4,7 @@ Partial Public Class fmAP215
 #Region "Windows Form Designer generated code "
 #End Region
 
-    Private Function SaveMATRPT(pFG As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, pvBBDate As String, pvSCDate As String, pvSCFlag As String)
+    Private Function SaveMATRPT(pFG As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, pvBBDate As String, pvSCDate As String, Optional pvSCFlag As String = "")
         On Error GoTo ErrHand
 
         SaveMATRPT = False
