@@ -147,7 +147,7 @@ Namespace bkLib
         End Function
 
         ''' <summary>Runs new SQL whose values are given as parameters @p0, @p1 ...</summary>
-        Friend Function ExecParams(ByVal psSQL As String, ByRef piRecAffected As Integer, ByVal ParamArray pvValues() As Object) As FitsRS
+        Public Function ExecParams(ByVal psSQL As String, ByRef piRecAffected As Integer, ByVal ParamArray pvValues() As Object) As FitsRS
             If mvCnt Is Nothing Then Throw New InvalidOperationException("The database connection is not open: " & MaskedCntStr())
             Using lc As DbCommand = mvCnt.CreateCommand()
                 lc.CommandText = psSQL
@@ -161,7 +161,7 @@ Namespace bkLib
             End Using
         End Function
 
-        Friend Function ExecParams(ByVal psSQL As String, ByVal ParamArray pvValues() As Object) As FitsRS
+        Public Function ExecParams(ByVal psSQL As String, ByVal ParamArray pvValues() As Object) As FitsRS
             Return ExecParams(psSQL, 0, pvValues)
         End Function
 

@@ -479,7 +479,8 @@ Namespace bkLib
         End Function
 
         Public Function DirExists(ByVal psPath As String) As Boolean
-            Return psPath <> "" AndAlso Directory.Exists(psPath)
+            ' A relative path written with "\" (C:\BK35_SD) is a folder name here only with this system's separator.
+            Return psPath <> "" AndAlso (Directory.Exists(psPath) OrElse Directory.Exists(psPath.Replace("\"c, Path.DirectorySeparatorChar)))
         End Function
 
         ''' <summary>The path ending in psSep (or another path separator).</summary>

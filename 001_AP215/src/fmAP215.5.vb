@@ -184,6 +184,100 @@ ErrHand:
         Resume Next
     End Sub
 
+    Private Sub cmdPrintRptD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrintRptD.Click
+        '期間進貨彙總表(D)
+        '列印期間內各物料之進貨(MATIO)彙總.
+        On Error GoTo ErrHand
+        Dim vvP As frmPrint, rs As FitsRS
+        Dim vMsg As String = ""
+        Dim vTitleLine, vTitleAlign
+        Dim vBBDate, vSCDate, vLine, vRcd, vMatRemark, vInQty, vSInQty
+
+        vBBDate = txtBBDate.Text : vSCDate = txtSCDate.Text
+        If vBBDate = "" Or vSCDate = "" Then
+            vMsg = _T("沒有輸入起訖日期")
+            frmMsg.ShowMsg(vMsg)
+            GoTo ExitSub
+        End If
+        If vBBDate > vSCDate Then
+            vMsg = _T("期初日期不可大於盤點日期")
+            frmMsg.ShowMsg(vMsg)
+            GoTo ExitSub
+        End If
+
+        ' One row per material received in the period, in MatList's order.
+        vSQL = "Select MATIO.MatName, Max(MatList.MatUnit) as MatUnit, Max(MatList.Remark) as Remark"
+        vSQL = vSQL & " , Sum(MATIO.InQty) as InQty, Sum(MATIO.SInQty) as SInQty"
+        vSQL = vSQL & " From MATIO left join MatList on MATIO.MatName = MatList.MatName"
+        vSQL = vSQL & " Where MATIO.OPDate >= @p0 And MATIO.OPDate <= @p1"
+        vSQL = vSQL & " Group By MatList.MatType, MatList.MatNo, MATIO.MatName"
+        vSQL = vSQL & " Order By MatList.MatType, MatList.MatNo, MATIO.MatName"
+        rs = goFC.ExecParams(vSQL, CVDate(vBBDate), CVDate(vSCDate))
+        If rs.EOF Then
+            vMsg = _T("無進貨入庫的資料")
+            frmMsg.ShowMsg(vMsg)
+            GoTo ExitSub
+        End If
+
+        vvP = New frmPrint
+        vMsg = _T("開始列印，請稍候...")
+        DisplblMsg(lblMsg, vMsg)
+        Me.Enabled = False
+
+        vvP.ResetPage(FGCOL_SCQty)
+        vvP.vsp.TableSep = "#;"
+        vTitleLine = _T("期間進貨彙總表")
+        vvP.fvHeader = vTitleLine
+        vvP.AddFGLine(vTitleLine)
+        vvP.fvProgID = App.EXEName & "(D)"
+        vTitleLine = _T("物料名稱#單位#進貨#轉入;")
+        vTitleAlign = "<2000#^600#>900#>900;"
+
+        With vvP.vsp
+            .Orientation = VSPrinter8Lib.OrientationSettings.orPortrait
+            .StartDoc()
+            .FontSize = 12
+            .TextAlign = VSPrinter8Lib.TextAlignSettings.taCenterBottom
+            vLine = _T("列印期間:") & txtBBDate.Text & " - " & txtSCDate.Text
+            .Paragraph = vLine
+            vvP.AddFGLine(vLine)
+            .CurrentY = .CurrentY + 200     '跳行
+            .FontSize = 9
+            .TextAlign = VSPrinter8Lib.TextAlignSettings.taJustBottom
+            .AddTable(vTitleAlign, "", vTitleLine, "", Color.Yellow, True)
+            vvP.AddFGLine(vTitleLine)
+            Do While Not rs.EOF()
+                vInQty = ValFS(rs("InQty") & "")
+                vSInQty = ValFS(rs("SInQty") & "")
+                ' Received in another unit ("*X=12"): converted as the stock calculation does.
+                vMatRemark = rs("Remark") & ""
+                If LeftFS(vMatRemark, 1) = "*" Then
+                    vInQty = ConvMatUnitQty(vInQty, vMatRemark)
+                    vSInQty = ConvMatUnitQty(vSInQty, vMatRemark)
+                End If
+                If vInQty <> 0 Or vSInQty <> 0 Then
+                    vRcd = rs("MatName") & "#" & rs("MatUnit") & "#" & vInQty & "#" & vSInQty & ";"
+                    .AddTable(vTitleAlign, vTitleLine, vRcd, "", "", True)
+                    vvP.AddFGLine(vRcd)
+                End If
+                rs.MoveNext()
+            Loop
+            .EndDoc()
+        End With
+
+        vvP.Show()
+
+ExitSub:
+        On Error Resume Next
+        Me.Enabled = True
+        Exit Sub
+
+ErrHand:
+        ErrorProc("cmdPrintRptD_Click")
+        Resume ExitSub
+        Resume Next
+    End Sub
+
     Private Sub cmdAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddNew.Click
         Dim vBakPath
         On Error GoTo ErrHand

@@ -26,7 +26,7 @@ Public Class frmNumKey
             Me.Controls.Add(lo)
         Next
         cmdOK.Text = _T("確定", "")
-        cmdOK.SetBounds(142, 176, 125, 44)
+        cmdOK.SetBounds(142, 226, 125, 44)
         cmdCancel.Text = _T("取消", "")
         cmdCancel.SetBounds(142, 276, 125, 44)
         Me.Controls.AddRange({cmdOK, cmdCancel})

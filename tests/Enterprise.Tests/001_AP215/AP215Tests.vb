@@ -459,6 +459,33 @@ Public Class AP215Tests
     End Sub
 
     <Fact>
+    Public Sub PeriodReceiptsSummary_SumsTheReceiptsOfEachMaterial()
+        MakeData()
+        OpenForm()
+        mvForm.txtBBDate.Text = msBB
+        mvForm.txtSCDate.Text = msSC
+        mvForm.cmdPrintRptD.PerformClick()
+        Dim ls As String = Report()
+        Assert.Contains("列印期間:" & msBB & " - " & msSC, ls)
+        ' B's 2 dozen are 24 pieces; A's receipt after the period is left out.
+        Assert.Contains("|" & Mat("A") & "|KG|10|2|", ls)
+        Assert.Contains("|" & Mat("B") & "|PC|24|0|", ls)
+        Assert.Contains("|" & Mat("C") & "||5|0|", ls)
+        ' A period with no receipts prints nothing.
+        mvForm.txtBBDate.Text = Fmt(mdBase.AddDays(5))
+        mvForm.txtSCDate.Text = Fmt(mdBase.AddDays(6))
+        Using dlg As New Dialogs()
+            Dim lsMsg As String = ""
+            dlg.Answer(Of frmMsg)(Sub(f)
+                                      lsMsg = f.lblText.Text
+                                      f.cmdOK.PerformClick()
+                                  End Sub)
+            mvForm.cmdPrintRptD.PerformClick()
+            Assert.Equal("無進貨入庫的資料", lsMsg)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PeriodSummary_NothingSavedForThePeriod()
         OpenForm()
         mvForm.txtBBDate.Text = msBB
