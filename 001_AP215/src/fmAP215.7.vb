@@ -225,9 +225,7 @@ ErrorHandler:
                 If rs.EOF Then
                     SetParamValue("SCDate", "")
                 Else
-                    ' TMPDate is replaced here, so the log line below records this remaining date.
-                    TMPDate = rs("SCDate") & ""
-                    SetParamValue("SCDate", FormatFS(TMPDate, gCalendar))
+                    SetParamValue("SCDate", FormatFS(rs("SCDate") & "", gCalendar))
                 End If
                 ErrStr = _T("清除庫存盤點表:") & TMPMonth & "-" & TMPDate
                 WriteAPLog(App.EXEName, _T("庫存盤點"), ErrStr)

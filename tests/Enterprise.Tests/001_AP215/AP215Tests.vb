@@ -420,7 +420,8 @@ Public Class AP215Tests
         End Using
         Assert.Empty(Query("SELECT rno FROM matrpt WHERE scdate = @p0", mdBase.AddDays(4)))
         Assert.Equal(0, mvForm.TabPage.SelectedIndex)
-        Assert.NotEmpty(Query("SELECT rno FROM xxaplog WHERE apid = 'AP215' AND apmsg LIKE @p0", "%" & msBB & "%"))
+        ' The log names the period cleared.
+        Assert.NotEmpty(Query("SELECT rno FROM xxaplog WHERE apid = 'AP215' AND apmsg = @p0", "清除庫存盤點表:" & msBB & "-" & msSC))
     End Sub
 
     <Fact>
