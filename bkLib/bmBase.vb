@@ -474,12 +474,12 @@ Namespace bkLib
 #End Region
 
 #Region " Files and programs "
+        ' A relative path written with "\" (C:\BK35_SD) is found here only with this system's separator.
         Public Function FileExists(ByVal psPath As String) As Boolean
-            Return psPath <> "" AndAlso File.Exists(psPath)
+            Return psPath <> "" AndAlso (File.Exists(psPath) OrElse File.Exists(psPath.Replace("\"c, Path.DirectorySeparatorChar)))
         End Function
 
         Public Function DirExists(ByVal psPath As String) As Boolean
-            ' A relative path written with "\" (C:\BK35_SD) is a folder name here only with this system's separator.
             Return psPath <> "" AndAlso (Directory.Exists(psPath) OrElse Directory.Exists(psPath.Replace("\"c, Path.DirectorySeparatorChar)))
         End Function
 
