@@ -1050,8 +1050,9 @@ Label1:
 
         On Error GoTo Label1
         Static RowTmp As Long
-        ' Outside browse mode, row changes must not overwrite the text boxes being edited.
-        If mvFormMode <> "BROWSEMODE" Then Exit Sub
+        ' Outside browse mode, row changes must not overwrite the text boxes being edited; the row
+        ' is still noted, so that moving back to the row shown before shows it again.
+        If mvFormMode <> "BROWSEMODE" Then RowTmp = fgList.Row : Exit Sub
 
         If RowTmp <> fgList.Row Then
             Call DataDisp()
