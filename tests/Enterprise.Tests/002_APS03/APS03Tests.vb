@@ -10,12 +10,17 @@ Imports Xunit
 ''' xxCODE (code type = a tag of its own).
 ''' </summary>
 Public Class APS03Tests
+    Implements IDisposable
 
     Private ReadOnly mvDir As String = Path.Combine(Path.GetTempPath(), TestDb.UniqueTag("aps03_"))
     Private ReadOnly mvTag As String = TestDb.UniqueTag("T")
 
     Public Sub New()
         TestDb.EnsureOpen()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        goFC.Execute("DELETE FROM xxcode WHERE codetype = " & QuotStr(mvTag))
     End Sub
 
     ''' <summary>The settings, logs and store values as the start sets them, in a folder of the test's own.</summary>
