@@ -2,7 +2,8 @@
 Public Class frmDate
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents calDate As New MonthCalendar With {.Location = New Point(12, 12), .MaxSelectionCount = 1}
+    ' Mono's MonthCalendar draws its days only in a font of 8 points.
+    Friend WithEvents calDate As New MonthCalendar With {.Location = New Point(12, 12), .MaxSelectionCount = 1, .Font = New Font(Control.DefaultFont.FontFamily, 8)}
     Friend WithEvents cmdOK As New Button With {.Size = New Size(90, 34), .DialogResult = DialogResult.OK}
     Friend WithEvents cmdCancel As New Button With {.Size = New Size(90, 34), .DialogResult = DialogResult.Cancel}
     Private msPicked As String = ""
