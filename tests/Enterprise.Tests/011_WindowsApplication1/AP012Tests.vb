@@ -266,6 +266,21 @@ Public Class AP012Tests
     End Sub
 
     <Fact>
+    Public Sub RepairTotals_OnTheBusinessDay_TakesItsUnsettledOrdersToo()
+        AddCheck("", mvTag, 300)
+        gOPDate = "2003/05/05"
+        Using frm As fmAP012 = OpenForm(), dlg As New Dialogs()
+            frm.TabPage.SelectedIndex = 1
+            frm.txtDateB.Text = gOPDate
+            frm.txtDateE.Text = gOPDate
+            dlg.Answer(Of frmMsg)(Sub(f) f.cmdOK.PerformClick())
+            frm.cmdUpdOrderHAmt.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+        End Using
+        Assert.Equal(270.0, ValFS(goFC.Execute("SELECT orderamt FROM orderh WHERE checkno = '" & mvTag & "'")(0)))
+    End Sub
+
+    <Fact>
     Public Sub ADateThatIsNoDate_OrAnEndBeforeTheBegin_DeletesAndWritesNothing()
         AddCheck("2001/01/01", mvTag)
         Dim lsFile As String = DDFile("2005/05/05")
