@@ -516,7 +516,7 @@ Namespace bkLib
                     ls = Encoding.Default.GetString(lb)
                 End Try
                 ls = ls.TrimStart(ChrW(&HFEFF))
-                ls = Text.RegularExpressions.Regex.Replace(ls, "charset\s*=\s*[""']?[\w-]+", "charset=utf-8", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                ls = Text.RegularExpressions.Regex.Replace(ls, "(charset\s*=\s*[""']?)[\w-]+", "${1}utf-8", Text.RegularExpressions.RegexOptions.IgnoreCase)
                 File.WriteAllText(psDst, ls, New UTF8Encoding(False))
                 Return True
             Catch ex As Exception

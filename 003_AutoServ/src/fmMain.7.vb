@@ -705,9 +705,9 @@ EHandle:
             Call writeFG(_T("日報表傳送"), _T("檔案沒找到", "") & sFile)
         End If
 
-        ' For RALRETIX, the Excel report replaces the HTML attachment, and DE2.xls is sent in a
+        ' For CHEFSCLUB, the Excel report replaces the HTML attachment, and DE2.xls is sent in a
         ' second mail.
-        If gvCustApp = "RALRETIX" Then
+        If gvCustApp = "CHEFSCLUB" Then
             sFile = App.Path & "\DE.xls"
             sFileEx = App.Path & "\DE2.xls"
         End If
@@ -740,7 +740,7 @@ EHandle:
             Call WriteLog(sResult)
             Exit Sub
         Else
-            If gvCustApp = "RALRETIX" Then
+            If gvCustApp = "CHEFSCLUB" Then
                 ' The second mail is sent only after the first one succeeds.
                 If Not SendAP7Mail(sTo, sSubject, sMsg, sFileEx, True) Then
                     sResult = "SendDailyReport:" & _T("SMTP傳送失敗")
