@@ -68,6 +68,7 @@ Public Class DailyReportTests
         Exec("DELETE FROM ocheck WHERE storeid = @p0", msTag)
         Exec("DELETE FROM orderi WHERE storeid = @p0", msTag)
         Exec("DELETE FROM orderh WHERE storeid = @p0", msTag)
+        Exec("DELETE FROM rpttimeset WHERE rpttimename = @p0", msTag)
         For Each ls In mvMCheck
             Exec("DELETE FROM m_check WHERE rno = @p0", CInt(ls))
         Next
@@ -193,6 +194,7 @@ Public Class DailyReportTests
         AddMCheck(mdDay.AddMonths(-6), 11, 11000)
         Dim liMark As Integer = New Random().Next(100000, 999999)
         AddMCheck(Date.Today, liMark, 1)
+        Exec("INSERT INTO rpttimeset (listno, rpttimename, timeb, timee) VALUES (0, @p0, '12:00', '14:00')", msTag)
         gvCustApp = "CHEFSCLUB"
 
         Run("GenDailyHtmlFile", msDay)
@@ -221,6 +223,8 @@ Public Class DailyReportTests
             Dim lvSheet = New HSSFWorkbook(lf).GetSheetAt(0)
             Assert.Equal(3000, lvSheet.GetRow(4).GetCell(1).NumericCellValue)     ' gross sales
             Assert.Equal(3200, lvSheet.GetRow(7).GetCell(1).NumericCellValue)     ' taxed sales
+            Dim lvSlot = Enumerable.Range(10, lvSheet.LastRowNum - 9).Select(Function(r) lvSheet.GetRow(r)).First(Function(r) r?.GetCell(0)?.StringCellValue = msTag)
+            Assert.Equal({1100.0, 2.0, 550.0}, {lvSlot.GetCell(1).NumericCellValue, lvSlot.GetCell(2).NumericCellValue, lvSlot.GetCell(3).NumericCellValue})
         End Using
         Using lf As New FileStream(Path.Combine(App.Path, "DE2.xls"), FileMode.Open, FileAccess.Read)
             Dim lvSheet = New HSSFWorkbook(lf).GetSheetAt(0)
