@@ -46,7 +46,8 @@ Public Class DailyReportTests
         gsAP7Host = "127.0.0.1"
         gsAP7UpDir = "02/" & msTag
         ' A business day no other test uses: the 2nd to the 28th of a month far ahead.
-        mdDay = New Date(3000 + New Random().Next(0, 900), New Random().Next(1, 13), New Random().Next(2, 29))
+        Dim lvRandom As New Random()
+        mdDay = New Date(3000 + lvRandom.Next(0, 900), lvRandom.Next(1, 13), lvRandom.Next(2, 29))
         msDay = Fmt(mdDay)
         mvFtp = TestHost.Ftp(Path.Combine(msDir, "ftp"), "ap7", "ap7")
         Directory.CreateDirectory(Path.Combine(mvFtp.Folder, "02", msTag, "upload"))
