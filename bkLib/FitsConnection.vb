@@ -46,7 +46,7 @@ Namespace bkLib
         End Sub
 
         ''' <summary>The database kind named by a connection string.</summary>
-        Public Shared Function KindOf(ByVal psCntStr As String) As AP303.DBType
+        Private Shared Function KindOf(ByVal psCntStr As String) As AP303.DBType
             Dim lsProv As String = CntValue(psCntStr, "Provider").ToUpperInvariant()
             If lsProv.StartsWith("SQLOLEDB") OrElse lsProv.StartsWith("SQLNCLI") OrElse lsProv.StartsWith("MSOLEDBSQL") Then Return AP303.DBType.MSSQL
             If lsProv.StartsWith("MICROSOFT.JET.OLEDB") OrElse lsProv.StartsWith("MICROSOFT.ACE.OLEDB") Then Return AP303.DBType.Access
@@ -301,9 +301,10 @@ Namespace bkLib
             End Try
         End Function
 
-        ''' <summary>Adds a line to the application log xxAPLog.</summary>
+        ''' <summary>Adds a line to the application log xxAPLog, with the user gUserID.</summary>
         Public Sub WriteAPLog(ByVal psProg As String, ByVal psTitle As String, ByVal psMsg As String)
-            ExecParams("INSERT INTO xxaplog (apid, aptitle, apmsg) VALUES (@p0, @p1, @p2)", If(psProg, ""), If(psTitle, ""), If(psMsg, ""))
+            ExecParams("INSERT INTO xxaplog (apid, aptitle, apmsg, userid) VALUES (@p0, @p1, @p2, @p3)",
+                       If(psProg, ""), If(psTitle, ""), If(psMsg, ""), If(gUserID, ""))
         End Sub
 
         ''' <summary>Writes the rows of psSQL to psFile: a header of the field names, then one line a row, tab-separated.</summary>
