@@ -68,7 +68,7 @@ Namespace bkLib
 
         ''' <summary>The value of psKey in section psSection of the settings file psFile; "" when missing.</summary>
         Public Function getIni(ByVal psFile As String, ByVal psSection As String, ByVal psKey As String) As String
-            If psFile = "" OrElse Not File.Exists(psFile) Then Return ""
+            If Not FileExists(psFile) Then Return ""
             Dim lbIn As Boolean = False
             For Each ls As String In File.ReadAllLines(psFile)
                 ls = ls.Trim()
@@ -475,11 +475,13 @@ Namespace bkLib
 
 #Region " Files and programs "
         Public Function FileExists(ByVal psPath As String) As Boolean
-            Return psPath <> "" AndAlso File.Exists(psPath)
+            ' A path written with "\" names a file here only with this system's separator (the files the program opens by it are there).
+            Return psPath <> "" AndAlso (File.Exists(psPath) OrElse File.Exists(psPath.Replace("\"c, Path.DirectorySeparatorChar)))
         End Function
 
         Public Function DirExists(ByVal psPath As String) As Boolean
-            Return psPath <> "" AndAlso Directory.Exists(psPath)
+            ' A relative path written with "\" (C:\BK35_SD) is a folder name here only with this system's separator.
+            Return psPath <> "" AndAlso (Directory.Exists(psPath) OrElse Directory.Exists(psPath.Replace("\"c, Path.DirectorySeparatorChar)))
         End Function
 
         ''' <summary>The path ending in psSep (or another path separator).</summary>
@@ -534,7 +536,9 @@ Namespace bkLib
 
         ''' <summary>Starts a program with arguments.</summary>
         Public Sub StartProg(ByVal psExe As String, ByVal psArgs As String, ByVal piMode As Integer)
-            Process.Start(psExe, psArgs)
+            ' As FileExists: a path written with "\" names the program here with this system's separator.
+            Dim lsExe As String = psExe.Replace("\"c, Path.DirectorySeparatorChar)
+            Process.Start(If(File.Exists(lsExe), lsExe, psExe), psArgs)
         End Sub
 
         ''' <summary>Opens a file with the program the system gives its kind.</summary>

@@ -296,9 +296,9 @@ ErrHand:
         If frmANumKey.ShowInput2(vs2, _T("請輸入手機號", ""), "") = False Then GoTo ExitHand
         vs = Trim(vs2)
         Dim vsUrl As String
-        ' The phone number goes in the URL path as typed, trimmed only. The server's reply is
-        ' shown to the user unchanged.
-        vsUrl = "http://203.0.113.10:3090/sendAQUrl/" & vs
+        ' The phone number goes in the URL path as typed, trimmed only, to the backup host's API.
+        ' The server's reply is shown to the user unchanged.
+        vsUrl = "http://" & msBackupHost & ":" & msBackupPort & "/sendAQUrl/" & vs
         vMsg = CallHttp(vsUrl, "")
         frmMsg.ShowMsg(vMsg, "", False)
 
@@ -338,7 +338,7 @@ ErrHand:
         On Error GoTo ErrHand
         vs = _T("本功能會清除現有發票設定資料, 確定要進行嗎?", "")
         If frmSure.ShowMsg(vs, "", True) Then
-            Dim vsLocalFile As String = App.Path & "\Reg_Bak.txt"
+            Dim vsLocalFile As String = App.Path & "\Reg_Bak.TXT"
             ' Deleted first so an old copy is never loaded if the download leaves no file.
             If FileExists(vsLocalFile) Then File.Delete(vsLocalFile)
             If Not GetFTP(msBackupHost, msFTPLoginID, msFTPLoginPWD, gsAP7UpDir, vsLocalFile, vs) Then
@@ -419,5 +419,459 @@ ErrHand:
         ErrorSave("CheckConnection", "")
         Resume Next
     End Function
+
+    '補傳日報: 選一天, 重新產生雲報表, 上傳並寄出業績回報
+    Private Sub cmdResendDailyReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdResendDailyReport.Click
+        Const PROC_NAME As String = "cmdResendDailyReport_Click"
+        Dim vsDate As String
+
+        On Error GoTo ErrHand
+        If frmDate.PickDate("", "") = False Then Exit Sub
+
+        vsDate = FormatFS(frmDate.DatePicked, gCalendar)
+        writeFG(_T("補傳日報", ""), vsDate)
+        GenDailyHtmlFile(vsDate)
+        FTPDailyHtmlUp()
+        SendDailyReport(vsDate)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '補傳DD檔: 選一天, 重新上傳當日DD檔及Reg/發票資料
+    Private Sub cmdResendDDfiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdResendDDfiles.Click
+        Const PROC_NAME As String = "cmdResendDDfiles_Click"
+        Dim vsDate As String
+        Dim vMsg As String
+
+        On Error GoTo ErrHand
+        If frmDate.PickDate("", "") = False Then Exit Sub
+
+        vsDate = FormatFS(frmDate.DatePicked, gCalendar)
+        If FTPDailyUp_DDFile(vsDate) Then
+            vMsg = _T("重傳DD檔作業完成", "") & vsDate
+        Else
+            vMsg = _T("重傳DD檔作業失敗", "") & vsDate
+        End If
+        FTPDailyUp_RegInvE()
+        writeFG(_T("DD上傳", ""), vMsg)
+        frmMsg.ShowMsg(vMsg, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '還原DDMenu檔: 雲備份的 DDMenu_Bak.TXT 放回上傳時取檔的地方
+    Private Sub cmdRestoreDDMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRestoreDDMenu.Click
+        Const PROC_NAME As String = "cmdRestoreDDMenu_Click"
+        Dim vs As String
+        Dim vsMainPath As String = "C:\BK35_SD"
+
+        On Error GoTo ErrHand
+        vs = _T("本功能會以雲備份覆蓋現有DDMenu檔, 確定要進行嗎?", "")
+        If Not frmSure.ShowMsg(vs, "", True) Then Exit Sub
+
+        If Not FitsDB.goFC.GetParamValue("BakPath", vsMainPath) Then vsMainPath = "C:\BK35_SD"
+        vs = AddBackslash(vsMainPath, "\") & "DDMenu_" & gStoreID & ".TXT"
+        ' 上傳時 BakPath 沒有此檔就取 C:\BK35\DAT 的
+        If Not FileExists(vs) AndAlso FileExists("C:\BK35\DAT\DDMenu_" & gStoreID & ".TXT") Then
+            vs = "C:\BK35\DAT\DDMenu_" & gStoreID & ".TXT"
+        End If
+        RestoreBakFile("DDMenu_Bak.TXT", vs)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '還原備份DD檔: 選一天, 雲備份的 DD<yyyymmdd>_Bak.TXT 放回 BakPath
+    Private Sub cmdRestoreDDfiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRestoreDDfiles.Click
+        Const PROC_NAME As String = "cmdRestoreDDfiles_Click"
+        Dim vsDate As String
+        Dim vsMainPath As String = "C:\BK35_SD"
+
+        On Error GoTo ErrHand
+        If frmDate.PickDate("", "") = False Then Exit Sub
+
+        vsDate = FormatFS(CVDate(frmDate.DatePicked), "YYYYMMDD")
+        If Not FitsDB.goFC.GetParamValue("BakPath", vsMainPath) Then vsMainPath = "C:\BK35_SD"
+        RestoreBakFile("DD" & vsDate & "_Bak.TXT", AddBackslash(vsMainPath, "\") & "DD" & vsDate & "_" & gStoreID & ".TXT")
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    ''' <summary>
+    ''' Downloads the backed-up file psBakName from the store's folder on the backup host and puts it
+    ''' in place as psTarget; the result is shown. A file the host lacks leaves psTarget as it was.
+    ''' </summary>
+    Private Function RestoreBakFile(ByVal psBakName As String, ByVal psTarget As String) As Boolean
+        Dim vs As String = ""
+        Dim vsLocalFile As String = App.Path & "\" & psBakName
+
+        On Error GoTo ErrHand
+        RestoreBakFile = False
+        If Not GetFTP(msBackupHost, msFTPLoginID, msFTPLoginPWD, gsAP7UpDir, vsLocalFile, vs) Then
+            vs = psBakName & _T("下載失敗.", "") & " " & vs
+        Else
+            File.Copy(vsLocalFile, psTarget, True)
+            vs = _T("雲備份檔已復原:", "") & psTarget
+            RestoreBakFile = True
+        End If
+        writeFG(_T("雲備份還原", ""), vs)
+        frmMsg.ShowMsg(vs, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Function
+ErrHand:
+        ErrorProc("RestoreBakFile")
+        Resume ExitHand
+    End Function
+
+    '下載備份InvE資料: 雲備份的發票資料檔放回 BK3\IP\InvE_Dir
+    Private Sub cmdRestoreInvE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRestoreInvE.Click
+        Const PROC_NAME As String = "cmdRestoreInvE_Click"
+        Dim vs As String = ""
+        Dim vsDir As String
+        Dim vMsg As String = ""
+
+        On Error GoTo ErrHand
+        vs = _T("本功能會以雲備份覆蓋現有發票資料檔, 確定要進行嗎?", "")
+        If Not frmSure.ShowMsg(vs, "", True) Then Exit Sub
+
+        vsDir = GetSetting("BK3", "IP", "InvE_Dir", "")
+        If vsDir = "" OrElse Not DirExists(vsDir) Then
+            vMsg = _T("沒有發票資料目錄(InvE_Dir):", "") & vsDir
+        Else
+            For Each vsName As String In {"invData.txt", "invLast.txt", "invNOBE.txt", "invNOBENext.txt"}
+                If GetFTP(msBackupHost, msFTPLoginID, msFTPLoginPWD, gsAP7UpDir, AddBackslash(vsDir, "\") & vsName, vs) Then
+                    vMsg = vMsg & _T("下載OK:", "") & vsName & vbCrLf
+                Else
+                    vMsg = vMsg & vsName & _T("下載失敗.", "") & vbCrLf
+                End If
+            Next
+        End If
+        writeFG(_T("雲備份還原", ""), Replace(vMsg, vbCrLf, " "))
+        frmMsg.ShowMsg(vMsg, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '還原當日交易資料: 雲端的 RT_TXN2.txt 載回資料庫, 之後以修正雲備份重號去除重複
+    Private Sub cmdRestoreRT_TXN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRestoreRT_TXN.Click
+        Const PROC_NAME As String = "cmdRestoreRT_TXN_Click"
+        Dim vs As String = ""
+        Dim viRecCount As Integer
+        Dim vsLocalFile As String = App.Path & "\RT_TXN2.txt"
+
+        On Error GoTo ErrHand
+        vs = _T("本功能會將雲端備份的當日交易資料載入資料庫, 確定要進行嗎?", "")
+        If Not frmSure.ShowMsg(vs, "", True) Then Exit Sub
+
+        If Not GetFTP(msBackupHost, msFTPLoginID, msFTPLoginPWD, gsAP7UpDir, vsLocalFile, vs) Then
+            vs = "無法下載雲端備份檔:" & GetFileName(vsLocalFile)
+        ElseIf RT_TXN_Restore(vsLocalFile, viRecCount) Then
+            vs = _T("雲端交易資料已還原:", "") & viRecCount & _T("筆", "") & vbCrLf & _T("請執行修正雲備份重號", "")
+        Else
+            vs = _T("雲端交易資料載入錯誤", "") & ", " & _T("已還原:", "") & viRecCount & _T("筆", "")
+        End If
+        writeFG(_T("雲備份還原", ""), Replace(vs, vbCrLf, " "))
+        frmMsg.ShowMsg(vs, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    ''' <summary>
+    ''' Loads every TABLECSV_&lt;table&gt; section of a transaction file (SaveDDTable's lines: the tag, a
+    ''' header of the field names, the rows) back into its table, each section in one transaction.
+    ''' piRecCount gets the rows added; False when a section could not be loaded.
+    ''' </summary>
+    Private Function RT_TXN_Restore(ByVal psFileName As String, ByRef piRecCount As Integer) As Boolean
+        Dim vsLines() As String
+        Dim vsTbl As String
+        Dim vsSection As List(Of String)
+        Dim vsTmp As String = ""
+        Dim viCnt, viRows As Integer
+        Dim viLine As Integer = 0
+        Dim vbOK As Boolean = True
+
+        On Error GoTo ErrHand
+        RT_TXN_Restore = False
+        piRecCount = 0
+        vsLines = File.ReadAllLines(psFileName, System.Text.Encoding.Default)
+        vsTmp = Path.GetTempFileName()
+        While viLine < vsLines.Length
+            If LeftFS(vsLines(viLine), 8) <> "TABLECSV" Then
+                viLine += 1
+                Continue While
+            End If
+            vsTbl = Mid(vsLines(viLine), 10)
+            vsSection = New List(Of String)
+            viLine += 1
+            While viLine < vsLines.Length AndAlso LeftFS(vsLines(viLine), 8) <> "TABLECSV"
+                If vsLines(viLine) <> "" Then vsSection.Add(vsLines(viLine))
+                viLine += 1
+            End While
+            File.WriteAllLines(vsTmp, vsSection, New UTF8Encoding(False))
+            If goFC.LoadText(vsTmp, vsTbl, viCnt, viRows) Then
+                piRecCount += viCnt
+            Else
+                vbOK = False
+                WriteLog("RT_TXN_Restore: " & vsTbl & " " & _T("載入錯誤", ""))
+            End If
+        End While
+        RT_TXN_Restore = vbOK
+
+ExitHand:
+        On Error Resume Next
+        If vsTmp <> "" Then File.Delete(vsTmp)
+        Exit Function
+ErrHand:
+        ErrorProc("RT_TXN_Restore")
+        Resume ExitHand
+    End Function
+
+    '識別碼(AP7CID): 存入 initBK3 讀取的參數
+    Private Sub cmdSetAP7CID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetAP7CID.Click
+        Const PROC_NAME As String = "cmdSetAP7CID_Click"
+        Dim vs As String
+
+        On Error GoTo ErrHand
+        vs = Trim(txtAP7CID.Text)
+        FitsDB.SetParamValue("AP7CID", vs)
+        gsAP7CID = vs
+        vs = _T("已設定", "") & " AP7CID:" & vs
+        writeFG("AP7CID", vs)
+        DisplblMsg(lblMsg, vs)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '主管郵箱: 存入參數 AP7EMail
+    Private Sub cmdSetEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetEmail.Click
+        Const PROC_NAME As String = "cmdSetEmail_Click"
+        Dim vs As String
+
+        On Error GoTo ErrHand
+        vs = Trim(txtEMail.Text)
+        FitsDB.SetParamValue("AP7EMail", vs)
+        msEMailList = vs & goFC.Param("AP7EMail2", "")
+        vs = _T("已設定", "") & " AP7EMail:" & vs
+        writeFG("AP7EMail", vs)
+        DisplblMsg(lblMsg, vs)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '密碼設定: 存入設定檔 AQPwd (簡訊發送AQ網址用)
+    Private Sub cmdSetAQPwd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetAQPwd.Click
+        Const PROC_NAME As String = "cmdSetAQPwd_Click"
+        Dim vs As String
+
+        On Error GoTo ErrHand
+        vs = Trim(txtAQPwd.Text)
+        putIni("AQPwd", vs)
+        vs = _T("已設定", "") & " " & _T("密碼", "")
+        writeFG("AQPwd", vs)
+        DisplblMsg(lblMsg, vs)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '測試發信: 寄一封測試信到主管郵箱
+    Private Sub cmdTestMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTestMail.Click
+        Const PROC_NAME As String = "cmdTestMail_Click"
+        Dim vsTo As String
+        Dim vs As String
+
+        On Error GoTo ErrHand
+        vsTo = Trim(txtEMail.Text)
+        If vsTo = "" Then vsTo = msEMailList
+        If vsTo = "" Then
+            frmMsg.ShowMsg(_T("請設定主管郵箱", ""), "", False)
+            GoTo ExitHand
+        End If
+        vs = gStoreID & "_" & _T("測試發信", "")
+        If SendAP7Mail(vsTo, vs, _T("雲服務測試郵件", "") & " " & Format(Now, "yyyy/MM/dd HH:mm:ss"), "", True) Then
+            vs = _T("測試發信OK:", "") & vsTo
+        Else
+            vs = _T("測試發信失敗:", "") & vsTo
+        End If
+        writeFG(_T("測試發信", ""), vs)
+        frmMsg.ShowMsg(vs, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '雲服務系統登錄: 向雲服務申請登錄, 顯示其回覆
+    Private Sub cmdCust_ADD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCust_ADD.Click
+        Const PROC_NAME As String = "cmdCust_ADD_Click"
+        Dim vs As String
+
+        On Error GoTo ErrHand
+        If Trim(txtAP7CID.Text) = "" Then
+            frmMsg.ShowMsg(_T("請設定AP7CID", ""), "", False)
+            GoTo ExitHand
+        End If
+        vs = "{" & DQuotStr("userid") & ":" & DQuotStr(txtAP7CID.Text) & "," &
+             DQuotStr("storeid") & ":" & DQuotStr(txtStoreID.Text) & "," &
+             DQuotStr("storename") & ":" & DQuotStr(txtInvHead0.Text) & "}"
+        vs = RT_TXN_POST("CustReg", vs)
+        If vs = "" Then vs = _T("雲服務沒有回應", "")
+        vs = _T("雲服務登錄:", "") & vs
+        writeFG(_T("雲服務登錄", ""), vs)
+        frmMsg.ShowMsg(vs, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '檢查授權: 重作啟動時的登錄(CUST_REG)檢查
+    Private Sub cmdCust_CHK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCust_CHK.Click
+        Const PROC_NAME As String = "cmdCust_CHK_Click"
+        Dim vs As String
+        Dim vsCustReg As String
+
+        On Error GoTo ErrHand
+        vsCustReg = getIni("CUST_REG")
+        If vsCustReg = "" Then
+            vs = _T("本機尚未進行登錄作業", "")
+        ElseIf gsAP7CID = "" Then
+            vs = _T("未設定AP7CID, 無法作自動備份服務作業", "")
+        ElseIf InStr(vsCustReg, gsAP7CID) < 1 Then
+            vs = _T("AP7CID檢查錯誤,請重新登錄", "")
+            putIni("CUST_REG", "")
+        Else
+            vs = _T("授權檢查OK", "")
+        End If
+        writeFG(_T("檢查授權", ""), vs)
+        frmMsg.ShowMsg(vs, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '上傳ITRI: 當日(未結帳日)已結帳的帳單上傳到 WebURL 的 web API
+    Private Sub cmdITSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdITSend.Click
+        Const PROC_NAME As String = "cmdITSend_Click"
+        Dim loITWS As ITWS
+        Dim loRS As FitsRS
+        Dim viCnt As Integer = 0
+
+        On Error GoTo ErrHand
+        vSQL = "Select c.CheckNo, c.CheckDate, c.BillTime, c.OrderAmt, "
+        vSQL = vSQL & " (Select Count(*) From OrderI i Where i.OPDate is null And i.RefCheckNo = c.CheckNo And i.DelMark = '') as ItemCnt "
+        vSQL = vSQL & " From OCheck c "
+        vSQL = vSQL & " Where c.OPDate is null And c.BillTime <> '' And c.DelMark = '' "
+        vSQL = vSQL & " Order by c.RNo "
+        loRS = goFC.Execute(vSQL, 0)
+
+        loITWS = New ITWS
+        While Not loRS.EOF
+            loITWS.AddCheck(loRS("CheckNo"), loRS("CheckDate") & " " & loRS("BillTime"), loRS("ItemCnt"), loRS("OrderAmt"))
+            viCnt += 1
+            loRS.MoveNext()
+        End While
+        loITWS.SendCheck()
+        writeFG(_T("上傳ITRI", ""), _T("上傳帳單數:", "") & viCnt)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
+
+    '維護下載: 以本店連線代號啟動遠端維護程式
+    Private Sub cmdTOPOS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTOPOS.Click
+        startPosRob(gsAP7CID)
+    End Sub
+
+    '更新版本: 由總部FTP下載新版程式, 取代目前的程式檔, 下次啟動時生效
+    Private Sub cmdUpdateProg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUpdateProg.Click
+        Const PROC_NAME As String = "cmdUpdateProg_Click"
+        Dim vs As String = ""
+        Dim vsProg As String = Path.Combine(App.Path, App.EXEName & ".exe")
+        Dim vsNew As String = Path.Combine(App.Path, "Update", App.EXEName & ".exe")
+
+        On Error GoTo ErrHand
+        vs = _T("確定要下載並更新程式版本嗎?", "")
+        If Not frmSure.ShowMsg(vs, "", True) Then Exit Sub
+
+        Directory.CreateDirectory(Path.GetDirectoryName(vsNew))
+        If Not GetFTP(gsAP7Host, msFTPLoginID, msFTPLoginPWD, "", vsNew, vs) Then
+            vs = GetFileName(vsNew) & _T("下載失敗.", "") & " " & vs
+        Else
+            ' 執行中的程式檔不能覆寫, 先改名為 .bak 再放入新版
+            If File.Exists(vsProg & ".bak") Then File.Delete(vsProg & ".bak")
+            If File.Exists(vsProg) Then File.Move(vsProg, vsProg & ".bak")
+            File.Move(vsNew, vsProg)
+            vs = _T("版本已更新, 程式重新啟動後生效", "")
+        End If
+        writeFG(_T("更新版本", ""), vs)
+        frmMsg.ShowMsg(vs, "", False)
+
+ExitHand:
+        On Error Resume Next
+        Exit Sub
+ErrHand:
+        ErrorProc(PROC_NAME)
+        Resume ExitHand
+    End Sub
 
 End Class

@@ -368,6 +368,7 @@ ErrHand:
         End If
 
         msCheckInvFix = getIni("CheckInvFix")
+        txtAQPwd.Text = getIni("AQPwd")
 
         cmdStop.Visible = False
         cmdExec.Visible = True

@@ -336,6 +336,10 @@ L1:
         End If
 
         writeFG("AP7CID", gsAP7CID)
+        txtAP7CID.Text = gsAP7CID
+        txtStoreID.Text = gStoreID
+        txtInvHead0.Text = GetSetting("BK3", "IP", "InvHead0", "")
+        txtEMail.Text = goFC.Param("AP7EMail", "")
         If gsAP7CID <> "" Then
             WriteLog("AP7UpDir:" & gsAP7UpDir)
             WriteLog("AP7Host:" & gsAP7Host & "/" & gsAP7Port)

@@ -1,9 +1,12 @@
 ' Stand-in for the company's cloud web services that 003_AutoServ calls over HTTP (the backup host's
-' API): RealTimeBackup and ClearRTFile, plus the cloud registration. It keeps each store's files in
-' the FTP server's folder for that store, <folder>/<first two characters of AP7CID>/<AP7CID>, where
-' AutoServ's FTP uploads land and from where it reads them back. The registration is a licence
-' check: this stand-in always refuses it.
-'   mono CloudHost.exe <port> <FTP server's folder>      (defaults: 3090 and ./ftproot)
+' API): RealTimeBackup and ClearRTFile, the survey link by SMS (sendAQUrl), plus the cloud registration.
+' It keeps each store's files in the FTP server's folder for that store, <folder>/<first two characters
+' of AP7CID>/<AP7CID>, where AutoServ's FTP uploads land and from where it reads them back. The
+' registration is a licence check: this stand-in always refuses it. It also stands in for the checks
+' upload web API that ITWS.vb calls (Token, v1/Upload/DATA1010, v1/Test/Upload/DATA1010): it issues
+' a token for the configured UBNO and ApiKey only and keeps the checks it receives under
+' <folder>/ITWS/<UBNO>.
+'   mono CloudHost.exe <port> <FTP server's folder> [<UBNO> <ApiKey>]   (defaults: 3090 and ./ftproot)
 Option Compare Text
 
 Imports System.IO
@@ -17,6 +20,7 @@ Public Module Program
         Dim liPort As Integer = If(args.Length > 0, CInt(args(0)), 3090)
         Dim lsFolder As String = If(args.Length > 1, args(1), "ftproot")
         Dim loHost As CloudServer = CloudServer.Start(liPort, lsFolder)
+        If args.Length > 3 Then loHost.ApiUBNO = args(2) : loHost.ApiKey = args(3)
         Console.WriteLine("CloudHost: http://127.0.0.1:" & loHost.Port & "/, folder " & loHost.Folder)
         Thread.Sleep(Timeout.Infinite)
     End Sub
@@ -30,6 +34,10 @@ Public Class CloudServer
     Public ReadOnly Folder As String
     Private ReadOnly mListener As New HttpListener
     Private ReadOnly mUTF8 As New UTF8Encoding(False)
+    ''' <summary>The credentials the checks upload API issues a token for; none when empty.</summary>
+    Public ApiUBNO As String = ""
+    Public ApiKey As String = ""
+    Private ReadOnly mTokens As New Dictionary(Of String, String)
 
     Private Sub New(ByVal piPort As Integer, ByVal psFolder As String)
         Port = piPort
@@ -67,7 +75,7 @@ Public Class CloudServer
                 Using loReader As New StreamReader(loCtx.Request.InputStream, Encoding.UTF8)
                     lsBody = loReader.ReadToEnd()
                 End Using
-                lsReply = Answer(loCtx.Request.Url.AbsolutePath.Trim("/"c), lsBody)
+                lsReply = Answer(loCtx.Request.Url.AbsolutePath.Trim("/"c), lsBody, loCtx.Request.Headers("Authorization"), liStatus)
                 If lsReply Is Nothing Then liStatus = 404 : lsReply = "not found"
             Catch ex As Exception
                 lsReply = "NG:" & ex.Message
@@ -86,8 +94,46 @@ Public Class CloudServer
     End Sub
 
     ''' <summary>The reply to one request; Nothing for an endpoint this host does not have.</summary>
-    Private Function Answer(ByVal psEndPoint As String, ByVal psBody As String) As String
+    Private Function Answer(ByVal psEndPoint As String, ByVal psBody As String, ByVal psAuth As String, ByRef piStatus As Integer) As String
+        If psEndPoint.StartsWith("sendAQUrl/") Then
+            ' The survey link goes by SMS to the phone number of the path; the request is kept.
+            Dim lsPhone As String = psEndPoint.Substring(10)
+            If lsPhone = "" OrElse Not lsPhone.All(AddressOf Char.IsDigit) Then Return "NG:phone"
+            File.AppendAllText(Path.Combine(Folder, "sendAQUrl.txt"), Now.ToString("yyyy/MM/dd HH:mm:ss ") & lsPhone & vbCrLf, mUTF8)
+            Return "OK"
+        End If
         Select Case psEndPoint
+            Case "Token"
+                ' grant_type=password&username=<UBNO>&password=<ApiKey>
+                Dim loForm = Web.HttpUtility.ParseQueryString(psBody)
+                If ApiUBNO = "" OrElse loForm("grant_type") <> "password" OrElse loForm("username") <> ApiUBNO OrElse loForm("password") <> ApiKey Then
+                    piStatus = 400
+                    Return "{""error"":""invalid_grant""}"
+                End If
+                Dim lsToken As String = Guid.NewGuid().ToString("N")
+                mTokens(lsToken) = ApiUBNO
+                Dim llNow As Long = CLng((Date.UtcNow - New Date(1970, 1, 1)).TotalSeconds)
+                Dim loReply As New JObject From {{"access_token", lsToken}, {"token_type", "bearer"}, {"expires_in", 86399},
+                    {"refresh_token", Guid.NewGuid().ToString("N")}, {"userName", ApiUBNO},
+                    {".issued", CStr(llNow)}, {".expires", CStr(llNow + 86399)}}
+                Return loReply.ToString(Newtonsoft.Json.Formatting.None)
+            Case "v1/Upload/DATA1010", "v1/Test/Upload/DATA1010"
+                ' {"金鑰":ApiKey,"上傳資料":[{"交易序號":..,"交易時間":..,"品項數":n,"點餐金額":n},..]}, "bearer <token>"
+                Dim lsParts As String() = If(psAuth, "").Split(" "c)
+                If lsParts.Length <> 2 OrElse lsParts(0).ToLower() <> "bearer" OrElse Not mTokens.ContainsKey(lsParts(1)) Then
+                    piStatus = 401
+                    Return "{""message"":""Authorization has been denied for this request.""}"
+                End If
+                Dim loMsg = JObject.Parse(psBody)
+                If CStr(loMsg("金鑰")) <> ApiKey Then Return "{""status"":false,""message"":""金鑰錯誤"",""data"":""""}"
+                Dim lsDir As String = Path.Combine(Folder, "ITWS", mTokens(lsParts(1)), If(psEndPoint.Contains("/Test/"), "Test", ""))
+                Directory.CreateDirectory(lsDir)
+                Dim loText As New StringBuilder
+                For Each loCheck As JToken In loMsg("上傳資料")
+                    loText.Append(loCheck.ToString(Newtonsoft.Json.Formatting.None)).Append(vbCrLf)
+                Next
+                File.AppendAllText(Path.Combine(lsDir, "DATA1010.txt"), loText.ToString(), mUTF8)
+                Return "{""status"":true,""message"":""OK"",""data"":""" & loMsg("上傳資料").Count() & """}"
             Case "RealTimeBackup"
                 ' {"userid":..,"InvNo":..,"InvLast":..,"InvNOBE":..,"TxnData":[{"line":".."},..]}
                 Dim loMsg = JObject.Parse(psBody)
