@@ -542,7 +542,12 @@ Namespace bkLib
 
         ''' <summary>Opens a file with the program the system gives its kind.</summary>
         Public Sub StartDoc(ByVal psFile As String, ByVal piShow As Integer)
-            Process.Start(New ProcessStartInfo(psFile) With {.UseShellExecute = True})
+            Try
+                Process.Start(New ProcessStartInfo(psFile) With {.UseShellExecute = True})
+            Catch ex As System.ComponentModel.Win32Exception
+                ' The system has no program for the file's kind: the text viewer shows it.
+                OpenTxtFile(psFile)
+            End Try
         End Sub
 #End Region
 

@@ -342,6 +342,7 @@ ErrHandle:
         Dim loReceiveStream As Stream = loResponse.GetResponseStream()
         Dim loReader As New StreamReader(loReceiveStream, Encoding.UTF8)
         puData.ResponseData = loReader.ReadToEnd()
+        loResponse.Close()
         ' The body is URL-decoded before it is parsed as JSON.
         puData.ResponseData = HttpUtility.UrlDecode(puData.ResponseData, Encoding.UTF8)
         ' The Auth response is not logged because it carries the access token.

@@ -786,6 +786,7 @@ ErrHand:
 
         loReader = New System.IO.StreamReader(loStrm, System.Text.Encoding.UTF8)
         lsHtml = loReader.ReadToEnd
+        loResp.Close()
         lsHtml = System.Web.HttpUtility.UrlDecode(lsHtml, System.Text.Encoding.UTF8)
 
         Return lsHtml

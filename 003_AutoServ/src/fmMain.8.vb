@@ -606,8 +606,9 @@ ProcErr:
 
         Dim pi As New ProcessStartInfo()
         If (OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-            ' Opens the chosen file with whatever program Windows associates with its extension.
-            System.Diagnostics.Process.Start(OpenFileDialog1.FileName)
+            ' Opens the chosen file with the program the system associates with its extension (the
+            ' library's text viewer where there is none).
+            StartDoc(OpenFileDialog1.FileName, 1)
         End If
 
 ExitProc:

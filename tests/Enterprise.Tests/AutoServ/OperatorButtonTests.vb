@@ -585,6 +585,31 @@ Public Class OperatorButtonTests
     End Sub
 
     <Fact>
+    Public Sub CloudCalls_OneAfterAnother_EachGetsItsAnswer()
+        moCloud.ApiUBNO = "12345678"
+        moCloud.ApiKey = "K" & msTag
+        AddIni("WebURL=http://127.0.0.1:" & moCloud.Port, "UBNO=12345678", "ApiKey=K" & msTag)
+        Sql("INSERT INTO ocheck (checkno, checkdate, billtime, orderamt) VALUES (@p0, current_date, '12:30:00', 10)", msTag & "1")
+        Start()
+        mvForm.txtAP7CID.Text = msCID
+        Dim llMsg As New List(Of String)
+        Using dlg As New Dialogs()
+            For i As Integer = 1 To 3
+                dlg.Answer(Of frmMsg)(Sub(f)
+                                          llMsg.Add(f.lblText.Text)
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+                Press(mvForm.cmdCust_ADD)
+            Next
+            Assert.Equal(0, dlg.Pending)
+        End Using
+        Press(mvForm.cmdITSend)
+        Press(mvForm.cmdITSend)
+        Assert.All(llMsg, Sub(ls) Assert.Equal("雲服務登錄:NG:registration refused", ls))
+        Assert.Equal(2, File.ReadAllLines(Path.Combine(msFtpDir, "ITWS", "12345678", "DATA1010.txt")).Count(Function(l) l.Contains(msTag)))
+    End Sub
+
+    <Fact>
     Public Sub TestMail_AServerThatDoesNotAnswer_IsShownAsAFailure()
         AddIni("SMTPHost=127.0.0.1", "SMTPPort=" & FreePort())
         Start()
