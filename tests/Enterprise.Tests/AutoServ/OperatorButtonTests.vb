@@ -171,7 +171,10 @@ Public Class OperatorButtonTests
         AddIni("SMTPHost=127.0.0.1", "SMTPPort=" & moSmtp.Port)
         SetParam("AP7EMail", "mgr" & msTag & "@localhost")
         SetParam("AP7EMail2", "")
-        AppFile("CDE.txt") : AppFile("CDL.txt")
+        For Each ls In {"CDE.txt", "CDL.txt", "DE.html", "ME.html", "ML.html", "SR.html", "YR.html", "ReportUp.html",
+                        "ME_Tmp.html", "ML_Tmp.html", "SR_Tmp.html", "YR_Tmp.html"}
+            AppFile(ls)
+        Next
         Dim ld As New Date(2200 + New Random().Next(0, 700), 3, 9)
         Dim lsLogged As String = "SELECT count(*) FROM xxaplog WHERE aptitle = '業績回報' AND apmsg = @p0"
         Dim liLogged As Integer = CInt(Sql(lsLogged, ld.ToString("yyyy/MM/dd")))
