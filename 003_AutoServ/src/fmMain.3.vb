@@ -368,6 +368,7 @@ ErrHand:
         End If
 
         msCheckInvFix = getIni("CheckInvFix")
+        txtAQPwd.Text = getIni("AQPwd")
 
         cmdStop.Visible = False
         cmdExec.Visible = True
@@ -785,6 +786,7 @@ ErrHand:
 
         loReader = New System.IO.StreamReader(loStrm, System.Text.Encoding.UTF8)
         lsHtml = loReader.ReadToEnd
+        loResp.Close()
         lsHtml = System.Web.HttpUtility.UrlDecode(lsHtml, System.Text.Encoding.UTF8)
 
         Return lsHtml
