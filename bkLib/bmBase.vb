@@ -549,6 +549,14 @@ Namespace bkLib
                 OpenTxtFile(psFile)
             End Try
         End Sub
+
+        ''' <summary>
+        ''' The path with this system's separator, as FileExists finds it: Move, Delete, CreateDirectory
+        ''' and MkDir take a relative path written with "\" (C:\BK35\DB\BK3.MDB) as one name here.
+        ''' </summary>
+        Public Function SysPath(ByVal psPath As String) As String
+            Return psPath.Replace("\"c, Path.DirectorySeparatorChar)
+        End Function
 #End Region
 
 #Region " Diagnostics "
@@ -628,7 +636,7 @@ Namespace bkLib
         Public Function DownloadItemJPG(ByVal psHost As String, ByVal psUser As String, ByVal psPwd As String, ByVal psRemoteDir As String,
                                         ByVal psLocalDir As String, ByVal psPattern As String, ByRef psMsg As String, ByVal poX As Object) As Boolean
             Try
-                Directory.CreateDirectory(psLocalDir)
+                Directory.CreateDirectory(SysPath(psLocalDir))
                 Dim llNames As New List(Of String)
                 If psPattern.IndexOfAny("*?".ToCharArray()) < 0 Then
                     llNames.Add(psPattern)

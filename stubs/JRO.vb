@@ -19,11 +19,13 @@ Namespace JRO
             File.Copy(lsSrc, lsDst)
         End Sub
 
+        ' The Data Source with this system's separator: a relative path written with "\" (C:\BK35\DB\BK3.MDB)
+        ' is not found here as written.
         Private Shared Function mfDataSource(ByVal psConnection As String) As String
             For Each lsPart In (If(psConnection, "")).Split(";"c)
                 Dim liEq As Integer = lsPart.IndexOf("="c)
                 If liEq > 0 AndAlso lsPart.Substring(0, liEq).Trim().Equals("Data Source", StringComparison.OrdinalIgnoreCase) Then
-                    Return lsPart.Substring(liEq + 1).Trim().Trim(""""c)
+                    Return lsPart.Substring(liEq + 1).Trim().Trim(""""c).Replace("\"c, Path.DirectorySeparatorChar)
                 End If
             Next
             Return ""

@@ -33,7 +33,7 @@ Partial Public Class fmMain
         vMDBBak = vBakDir & "BK3.Bak"
         vMDBBKMenu = vBakDir & "BK35Menu.Bak"
         '--刪除檔案
-        If FileExists(vMDBTMP) Then File.Delete(vMDBTMP)
+        If FileExists(vMDBTMP) Then File.Delete(SysPath(vMDBTMP))
 
         vP = "01."
         File.Copy(vBakDir & "BK35MENU.MDB", vMDBBKMenu, True)
@@ -56,14 +56,14 @@ Partial Public Class fmMain
         '--備份檔
         vP = "20."
         ' File.Move throws if the target exists, so the previous backup is deleted first.
-        If FileExists(vMDBBak) Then File.Delete(vMDBBak)
+        If FileExists(vMDBBak) Then File.Delete(SysPath(vMDBBak))
         vP = "21."
-        File.Move(vMDBSource, vMDBBak)
+        File.Move(SysPath(vMDBSource), SysPath(vMDBBak))
         '--更新MDB檔
         vP = "22."
         ' Runs only after the old file has been moved to .Bak, so a copy of the data always exists
         ' under one of the two names.
-        File.Move(vMDBTMP, vMDBSource)
+        File.Move(SysPath(vMDBTMP), SysPath(vMDBSource))
 
         compackBacupMDB = True
 

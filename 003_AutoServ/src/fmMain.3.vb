@@ -40,10 +40,10 @@ Partial Public Class fmMain
         lsJPBaseDir = (lsBaseDir & "\ItemJPG")
         lsUploadDir = (lsBaseDir & "\Upload")
         If Not DirExists(lsJPBaseDir) Then
-            MkDir(lsJPBaseDir)
+            MkDir(SysPath(lsJPBaseDir))
         End If
         If Not DirExists(lsUploadDir) Then
-            MkDir(lsUploadDir)
+            MkDir(SysPath(lsUploadDir))
         End If
         lsCmd = ""
         lsMenuExtMDB = ""
@@ -322,7 +322,7 @@ ErrHand:
         If DirExists("C:\BK35\AP7") Then
             msUploadAQDir = "C:\BK35\AP7\Upload"
             If Not DirExists(msUploadAQDir) Then
-                MkDir(msUploadAQDir)
+                MkDir(SysPath(msUploadAQDir))
             End If
         Else
             msUploadAQDir = ""

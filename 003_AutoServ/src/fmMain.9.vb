@@ -223,21 +223,21 @@ L1:
         ' The case-insensitive check keeps a file already picked up by getLogFiles from being
         ' listed twice.
         If Not lst.Contains(lsFile, StringComparer.OrdinalIgnoreCase) Then
-            If IO.File.Exists(lsFile) Then
+            If FileExists(lsFile) Then
                 lst.Add(lsFile)
             End If
         End If
 
         lsFile = "C:\BK35\LOG\AP03.Err"
         If Not lst.Contains(lsFile, StringComparer.OrdinalIgnoreCase) Then
-            If IO.File.Exists(lsFile) Then
+            If FileExists(lsFile) Then
                 lst.Add(lsFile)
             End If
         End If
 
         lsFile = "C:\BK35\Dat\AP03.INI"
         If Not lst.Contains(lsFile, StringComparer.OrdinalIgnoreCase) Then
-            If IO.File.Exists(lsFile) Then
+            If FileExists(lsFile) Then
                 lst.Add(lsFile)
             End If
         End If
@@ -310,20 +310,20 @@ L1:
 
         lsFile = "C:\" & psProgID & "\" & psProgID & ".INI"
         If Not plst.Contains(lsFile, StringComparer.OrdinalIgnoreCase) Then
-            If IO.File.Exists(lsFile) Then
+            If FileExists(lsFile) Then
                 plst.Add(lsFile)
             End If
         End If
         lsFile = "C:\" & psProgID & "\" & psProgID & ".LOG"
         If Not plst.Contains(lsFile, StringComparer.OrdinalIgnoreCase) Then
-            If IO.File.Exists(lsFile) Then
+            If FileExists(lsFile) Then
                 plst.Add(lsFile)
             End If
         End If
 
         lsFile = "C:\" & psProgID & "\" & psProgID & ".ERR"
         If Not plst.Contains(lsFile, StringComparer.OrdinalIgnoreCase) Then
-            If IO.File.Exists(lsFile) Then
+            If FileExists(lsFile) Then
                 plst.Add(lsFile)
             End If
         End If
@@ -354,7 +354,8 @@ L1:
             For Each dra In lst
                 ' psDateB is a string and is converted to a date for this comparison.
                 If dra.LastWriteTime >= psDateB Then
-                    plst.Add(dra.FullName)
+                    ' Named under psPath as SendLog names its files, so its check finds the file listed.
+                    plst.Add(psPath & "\" & dra.Name)
                 End If
             Next
 
