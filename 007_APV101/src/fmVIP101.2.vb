@@ -364,6 +364,75 @@ L1:
         Resume Next
     End Function
 
+    ''' <summary>
+    ''' Saves the points grid to VIPPointI: rows added on the form (RowData 1) are inserted and get
+    ''' their RNo, rows marked deleted (RowData -1) are deleted and leave the grid. Other rows are
+    ''' left as they are. Returns False at the first row that fails; the rows before it stay saved.
+    ''' </summary>
+    Private Function ExecAUDitems() As Boolean
+        On Error GoTo L1
+        Dim lvRow As Integer
+        Dim loPoint As VIPPointI
+
+        ExecAUDitems = False
+        For lvRow = fgVIPPoint.Rows - 1 To 1 Step -1
+            Select Case fgVIPPoint.RowData(lvRow)
+                Case 1
+                    loPoint = New VIPPointI
+                    loPoint.VIPNo = fgVIPPoint(lvRow, FGVIPPOINT_CustNo) & ""
+                    loPoint.VIPName = fgVIPPoint(lvRow, FGVIPPOINT_CustName) & ""
+                    loPoint.ItemType = fgVIPPoint(lvRow, FGVIPPOINT_ItemType) & ""
+                    loPoint.TransDate = fgVIPPoint(lvRow, FGVIPPOINT_TransDate) & ""
+                    loPoint.Point = Convert.ToInt32(ValFS(fgVIPPoint(lvRow, FGVIPPOINT_Point) & ""))
+                    loPoint.Remark = fgVIPPoint(lvRow, FGVIPPOINT_Remark) & ""
+                    If loPoint.AddNew(goFC) = False Then Exit Function
+                    fgVIPPoint(lvRow, FGVIPPOINT_RNo) = loPoint.RNo
+                    fgVIPPoint.RowData(lvRow) = 0
+                Case -1
+                    If goFC.DelByRNo("VIPPointI", Convert.ToInt64(ValFS(fgVIPPoint(lvRow, FGVIPPOINT_RNo) & ""))) = False Then Exit Function
+                    fgVIPPoint.RemoveItem(lvRow)
+            End Select
+        Next
+        ExecAUDitems = True
+L0:
+        On Error Resume Next
+        Exit Function
+L1:
+        ErrorProc("ExecAUDitems")
+        Resume L0
+        Resume Next
+    End Function
+
+    ''' <summary>
+    ''' Logs the change of a customer: each of the boxes whose original DataDisp keeps in Tag is
+    ''' compared with what was saved, and the changed ones go to the AP log and the log file as
+    ''' "number|name|field:old=>new|...". The saved values then become the originals.
+    ''' </summary>
+    Private Sub WriteCustLog()
+        On Error GoTo L1
+        Dim lvMsg As String = ""
+        Dim loBox As TextBox
+
+        For Each loBox In New TextBox() {txtCustNO, txtIDNo, txtIsuDate, txtFirstDate, txtGoodThru}
+            If loBox.Text <> loBox.Tag & "" Then
+                lvMsg = lvMsg & Mid(loBox.Name, 4) & ":" & loBox.Tag & "=>" & loBox.Text & "|"
+            End If
+            loBox.Tag = loBox.Text
+        Next
+        If lvMsg <> "" Then
+            lvMsg = txtCustNO.Text & "|" & txtCustName.Text & "|" & lvMsg
+            WriteAPLog(App.EXEName, _T("變更客戶資料", ""), lvMsg, Nothing)
+            WriteLog(_T("變更客戶資料", "") & ":" & lvMsg)
+        End If
+L0:
+        On Error Resume Next
+        Exit Sub
+L1:
+        ErrorProc("WriteCustLog")
+        Resume L0
+        Resume Next
+    End Sub
+
     Private Function ExecLockEdit()
         On Error GoTo L0
 

@@ -861,6 +861,40 @@ LocalError:
     End Sub
 
 
+    Private Sub txtTPoint_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTPoint.TextChanged
+
+    End Sub
+
+    Private Sub txtTPoint_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTPoint.Validating
+        On Error GoTo LocalError
+
+        Dim lvRemark As String = ""
+        Dim lvPoint As Int64
+        Dim lvTextBox As TextBox
+
+        lvTextBox = TryCast(sender, TextBox)
+        lvTextBox.Text = TrimFS(lvTextBox.Text)
+
+        If lvTextBox.Text = "" Then
+            Exit Sub
+        End If
+
+        ' The points are saved as a whole number (MoveData), so only a whole number is accepted.
+        If Int64.TryParse(lvTextBox.Text, lvPoint) = False Then
+            e.Cancel = True
+            lvTextBox.SelectAll()
+            lvRemark = _T("資料格式錯誤", "")
+            DisplblMsg(lblMsg, lvRemark, 0)
+        End If
+
+ExitSub:
+        On Error Resume Next
+        Exit Sub
+LocalError:
+        ErrorProc(lvTextBox.Name & "_Validating")
+        Resume ExitSub
+    End Sub
+
     Private Sub pagItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pagItem4.Click
 
     End Sub
@@ -922,6 +956,28 @@ ExitSub:
         Exit Sub
 LocalError:
         ErrorProc("tabItem_SelectedTabChanged")
+        Resume ExitSub
+    End Sub
+
+    Private Sub TabPage_SelectedTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabPage.SelectedTabChanged
+        On Error GoTo LocalError
+
+        ' 客戶點數處裡: the customer's point rows are loaded when the page is shown. DataDisp cuts the
+        ' grid back to its header for each customer, so rows added or deleted here stay until saved.
+        If TabPage.SelectedIndex = 4 And fgVIPPoint.Rows = 1 And (mvFormMode = "BROWSEMODE" Or mvFormMode = "UPDATEMODE") Then
+            vSQL = "Select RNo, VIPNo, VIPName, ItemType, TransDate, Point, Remark From VIPPointI "
+            vSQL &= " Where VIPNo = " & QuotStr(textCustNo.Text, False)
+            vSQL &= " Order By TransDate, RNo "
+            FGLoad(fgVIPPoint, vSQL)
+            fgVIPPoint.AutoSize(0, fgVIPPoint.Cols - 1)
+            DispCalcVipPoint()
+        End If
+
+ExitSub:
+        On Error Resume Next
+        Exit Sub
+LocalError:
+        ErrorProc("TabPage_SelectedTabChanged")
         Resume ExitSub
     End Sub
 

@@ -17,7 +17,7 @@ Partial Public Class fmVIP101
         DoEvents()
 
         Dim oToolTip As New ToolTip
-        oToolTip.SetToolTip(Me.lblProgID, UpdateDate)
+        oToolTip.SetToolTip(Me.lblProgID, App.UpdateDate)
         Me.Text = ""
         initCaption(Me, False)
         Me.lblDate.Text = Format(DateTime.Now, gCalendar)

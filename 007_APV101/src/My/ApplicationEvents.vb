@@ -1,0 +1,16 @@
+Namespace My
+    ' The following events are available for MyApplication:
+    ' Startup: Raised when the application starts, before the startup form is created.
+    ' Shutdown: Raised after all application forms are closed.
+    Partial Friend Class MyApplication
+
+        ' The main form does all its set-up in its constructor, so the settings, the connection
+        ' and the store's values are loaded here first.
+        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+            InitGlobal(App.EXEName & ".ini", ".")
+            ConnectADO(gCntStr, gCnt, 7)
+            goFC = New FitsConnection(gCnt, gCntStr)
+            initBK3()
+        End Sub
+    End Class
+End Namespace
