@@ -103,8 +103,9 @@ ErrorHandler:
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        ' Hiding ends ShowDialog with Tag still 0, which SetQuery reads as a cancel.
-        Me.Hide()
+        ' The dialog result hides the form and ends ShowDialog with Tag still 0, which SetQuery reads
+        ' as a cancel. (A bare Hide leaves the calling form disabled under Mono.)
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
@@ -353,7 +354,7 @@ ErrorHandler:
             ' accepted.
             Me.Tag = mvRecCount
 
-            Me.Hide()
+            Me.DialogResult = DialogResult.OK
         End If
 
         Me.Enabled = True
