@@ -147,7 +147,7 @@ Namespace bkLib
         End Function
 
         ''' <summary>Runs new SQL whose values are given as parameters @p0, @p1 ...</summary>
-        Friend Function ExecParams(ByVal psSQL As String, ByRef piRecAffected As Integer, ByVal ParamArray pvValues() As Object) As FitsRS
+        Public Function ExecParams(ByVal psSQL As String, ByRef piRecAffected As Integer, ByVal ParamArray pvValues() As Object) As FitsRS
             If mvCnt Is Nothing Then Throw New InvalidOperationException("The database connection is not open: " & MaskedCntStr())
             Using lc As DbCommand = mvCnt.CreateCommand()
                 lc.CommandText = psSQL
@@ -161,7 +161,7 @@ Namespace bkLib
             End Using
         End Function
 
-        Friend Function ExecParams(ByVal psSQL As String, ByVal ParamArray pvValues() As Object) As FitsRS
+        Public Function ExecParams(ByVal psSQL As String, ByVal ParamArray pvValues() As Object) As FitsRS
             Return ExecParams(psSQL, 0, pvValues)
         End Function
 
@@ -301,9 +301,10 @@ Namespace bkLib
             End Try
         End Function
 
-        ''' <summary>Adds a line to the application log xxAPLog.</summary>
+        ''' <summary>Adds a line to the application log xxAPLog, with the user gUserID.</summary>
         Public Sub WriteAPLog(ByVal psProg As String, ByVal psTitle As String, ByVal psMsg As String)
-            ExecParams("INSERT INTO xxaplog (apid, aptitle, apmsg) VALUES (@p0, @p1, @p2)", If(psProg, ""), If(psTitle, ""), If(psMsg, ""))
+            ExecParams("INSERT INTO xxaplog (apid, aptitle, apmsg, userid) VALUES (@p0, @p1, @p2, @p3)",
+                       If(psProg, ""), If(psTitle, ""), If(psMsg, ""), If(gUserID, ""))
         End Sub
 
         ''' <summary>Writes the rows of psSQL to psFile: a header of the field names, then one line a row, tab-separated.</summary>
