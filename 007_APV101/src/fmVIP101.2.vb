@@ -99,7 +99,9 @@ Partial Public Class fmVIP101
             End If
 
             lblCheckTotal.Text = ""
-            tabItem.SelectedIndex = 0
+            ' Back to the first shown item page (initForm hides page 0), so the check and card pages
+            ' load the new customer when chosen again.
+            tabItem.SelectedIndex = 1
             '帶出客戶號、姓名
             textCustNo.Text = txtCustNO.Text
             textCustName.Text = txtCustName.Text

@@ -426,6 +426,8 @@ ErrHandler:
         vSQL = vSQL & " Where CustNo = " & bmBase.QuotStr(vCustNo)
         FitsDB.goFC.Execute(vSQL)
         txtTPoint.Text = vTotalPoint
+        ' The list row is read again, so the customer shown later keeps the new points.
+        If mvFormMode <> "ADDNEWMODE" Then RefreshFGListRow()
         vMsg = "重設點數: " & vTotalPoint
         frmMsg.ShowMsg(vMsg)
 Ending:

@@ -370,6 +370,7 @@ Public Class APV101Tests
     <Fact>
     Public Sub RecalcPoints_SavesPointsAndChecksSinceSettlement()
         NewCust("1", "甲")
+        NewCust("2", "乙")
         NewPoint("1", "贈點", "2024/02/01", 20)
         NewCheck("1", "C1", "2024/05/01", 1050)
         NewCheck("1", "C2", "2024/07/01", 560)
@@ -390,11 +391,15 @@ Public Class APV101Tests
         Assert.Equal("35", rs("TPoint"))
         Assert.Equal("2024/08/01", rs("PointValidDate"))
         Assert.Equal("35", mvForm.txtTPoint.Text)
+        mvForm.cmdNext.PerformClick()
+        mvForm.cmdPrevious.PerformClick()
+        Assert.Equal("35", mvForm.txtTPoint.Text)
     End Sub
 
     <Fact>
     Public Sub Spending_ChecksTotalOrderLines_Printed()
         NewCust("1", "甲")
+        NewCust("2", "乙")
         NewCheck("1", "C1", "2024/05/01", 1000)
         NewCheck("1", "C2", "2024/07/01", 500)
         goFC.Execute("INSERT INTO orderi (storeid, tblname, itemname, qty, amt, remark, orderuserid, refcheckno, ordertime, listno) VALUES " &
@@ -419,6 +424,12 @@ Public Class APV101Tests
         Dim lsHtml As String = Report()
         Assert.Contains(">" & mvTag & "C2</td>", lsHtml)
         Assert.Contains(">合計</td><td style=""width:167px;text-align:center""></td><td style=""width:73px;text-align:right"">1500</td>", lsHtml)
+
+        ' The next customer's checks are loaded when the page is chosen again.
+        mvForm.cmdNext.PerformClick()
+        Assert.Equal(1, mvForm.tabItem.SelectedIndex)
+        mvForm.tabItem.SelectedIndex = 3
+        Assert.Equal(1, mvForm.fgCheck.Rows)
     End Sub
 
     <Fact>
