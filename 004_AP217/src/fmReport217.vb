@@ -15,7 +15,7 @@ Public Class fmReport217
         Dim toolTip1 As New System.Windows.Forms.ToolTip
 
         'Set up the ToolTip text for the Object.
-        toolTip1.SetToolTip(lblProgID, UpdateDate)
+        toolTip1.SetToolTip(lblProgID, App.UpdateDate)
 
         Me.Top = 0 : Me.Left = 0
         Me.Cursor = Cursors.WaitCursor
@@ -29,7 +29,7 @@ Public Class fmReport217
         Me.Text = ""
 
         '2.	Programid :  EXEName
-        lblProgID.Text = EXEName
+        lblProgID.Text = App.EXEName
 
         '4.	日期：	bl's Date look function
         lblDate.Text = Format(Now, "yyyy-MM-dd")
@@ -205,7 +205,7 @@ L1:
             wTitle = _T("期間廠商別彙總表")
             frmPrint.fvHeader = wTitle
             frmPrint.AddFGLine(wTitle)
-            frmPrint.fvProgID = EXEName & "(S)"
+            frmPrint.fvProgID = App.EXEName & "(S)"
 
             '-- table heading
             wTitle = _T("編號|廠商名稱|進貨金額;")
@@ -328,7 +328,7 @@ L1:
             wTitle = _T("期間進貨明細表")
             frmPrint.fvHeader = wTitle
             frmPrint.AddFGLine(wTitle)
-            frmPrint.fvProgID = EXEName & "(S)"
+            frmPrint.fvProgID = App.EXEName & "(S)"
 
             '-- table heading
             wTitle = _T("進貨日期|進貨單號|貨品編號|貨品名稱|單位|數量|進價|金 額|備註;")
