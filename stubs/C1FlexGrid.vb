@@ -183,6 +183,7 @@ Namespace C1.Win.C1FlexGrid.Classic
             End With
             Controls.Add(mvGrid)
             Cols = 10
+            Rows = 1
         End Sub
 
 #Region "Designer settings"
@@ -292,6 +293,12 @@ Namespace C1.Win.C1FlexGrid.Classic
             End Set
         End Property
 
+        ''' <summary>Focus() on the grid puts the focus in its cells.</summary>
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            mvGrid.Focus()
+        End Sub
+
         Protected Overrides Sub OnBackColorChanged(e As EventArgs)
             MyBase.OnBackColorChanged(e)
             mvGrid.DefaultCellStyle.BackColor = BackColor
@@ -315,6 +322,7 @@ Namespace C1.Win.C1FlexGrid.Classic
                         mvGrid.Rows.Add(value - liOld)
                         mpStyleRows(liOld)
                     Else
+                        mvGrid.CurrentCell = Nothing
                         Do While mvGrid.RowCount > value
                             mvGrid.Rows.RemoveAt(mvGrid.RowCount - 1)
                         Loop
@@ -324,6 +332,7 @@ Namespace C1.Win.C1FlexGrid.Classic
                     mvSync = False
                 End Try
                 mpKeepCursor()
+                mpShowCursor()
             End Set
         End Property
 
@@ -583,12 +592,14 @@ Namespace C1.Win.C1FlexGrid.Classic
         Public Sub RemoveItem(ByVal row As Integer)
             mvSync = True
             Try
+                mvGrid.CurrentCell = Nothing
                 mvGrid.Rows.RemoveAt(row)
                 If mvFixedRows > mvGrid.RowCount Then mvFixedRows = mvGrid.RowCount
             Finally
                 mvSync = False
             End Try
             mpKeepCursor()
+            mpShowCursor()
         End Sub
 
         ''' <summary>First row from startRow whose cell in col matches item, or -1.</summary>
@@ -794,7 +805,7 @@ Namespace C1.Win.C1FlexGrid.Classic
         End Sub
 
         Private Sub mvGrid_CurrentCellChanged(sender As Object, e As EventArgs) Handles mvGrid.CurrentCellChanged
-            If mvSync OrElse Not mvGrid.Focused OrElse mvGrid.CurrentCell Is Nothing Then Exit Sub
+            If mvSync OrElse mvGrid.CurrentCell Is Nothing Then Exit Sub
             If mvGrid.CurrentCell.RowIndex < mvFixedRows Then Exit Sub
             mpMoveTo(mvGrid.CurrentCell.RowIndex, mvGrid.CurrentCell.ColumnIndex)
         End Sub
@@ -860,6 +871,10 @@ Namespace C1.Win.C1FlexGrid.Classic
         ' The DataGridView's own editing goes through the same three events.
         Private Sub mvGrid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles mvGrid.CellBeginEdit
             mvCommit = False
+            If mvEditable = EditableSettings.flexEDNone OrElse e.RowIndex < mvFixedRows OrElse e.ColumnIndex < mvFixedCols Then
+                e.Cancel = True
+                Exit Sub
+            End If
             mpMoveTo(e.RowIndex, e.ColumnIndex)
             If Not mfBeforeEdit(e.RowIndex, e.ColumnIndex) Then e.Cancel = True
         End Sub
@@ -876,15 +891,10 @@ Namespace C1.Win.C1FlexGrid.Classic
             End If
         End Sub
 
-        Private Sub mvGrid_CellParsing(sender As Object, e As DataGridViewCellParsingEventArgs) Handles mvGrid.CellParsing
-            If Not mvCommit Then Exit Sub
-            e.Value = mvEditText
-            e.ParsingApplied = True
-        End Sub
-
         Private Sub mvGrid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles mvGrid.CellEndEdit
             If Not mvCommit Then Exit Sub
             mvCommit = False
+            mvGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = mvEditText
             RaiseEvent AfterEdit(Me, New RowColEventArgs(e.RowIndex, e.ColumnIndex))
         End Sub
 
@@ -963,17 +973,16 @@ Namespace C1.Win.C1FlexGrid.Classic
             Return String.Compare(ls1, ls2, StringComparison.CurrentCulture)
         End Function
 
-        ''' <summary>Fixed rows from piFrom on: frozen, read-only, in the fixed colour; the rest plain.</summary>
+        ''' <summary>Rows from piFrom on: the fixed ones frozen and in the fixed colour, the others plain.</summary>
         Private Sub mpStyleRows(ByVal piFrom As Integer)
             mvSync = True
             Try
-                For lr = 0 To mvGrid.RowCount - 1
+                For lr = piFrom To mvGrid.RowCount - 1
                     Dim lvRow = mvGrid.Rows(lr)
                     Dim lvFixed As Boolean = lr < mvFixedRows
-                    If lr < piFrom AndAlso Not lvFixed AndAlso Not lvRow.Frozen Then Continue For
+                    If Not lvFixed AndAlso Not lvRow.Frozen Then Continue For
                     lvRow.Frozen = lvFixed
                     lvRow.DefaultCellStyle.BackColor = If(lvFixed, mvBackColorFixed, Color.Empty)
-                    If lr >= piFrom Then lvRow.Height = mvGrid.RowTemplate.Height
                 Next
             Finally
                 mvSync = False
