@@ -1,0 +1,301 @@
+Imports System.IO
+Imports System.Reflection
+Imports AP217
+Imports bkLib
+Imports C1.Win.C1FlexGrid.Classic
+Imports fpsGlobal
+Imports Xunit
+
+''' <summary>
+''' 004_AP217: ordering and receiving, driven through its four forms as a user does it, on materials
+''' of a material type of the test's own (MatList), on a business day of its own far in the past, and
+''' with the settings file, logs and report pages in a folder of its own.
+''' </summary>
+Public Class AP217Tests
+    Implements IDisposable
+
+    Private ReadOnly mvDir As String = Path.Combine(Path.GetTempPath(), TestDb.UniqueTag("ap217_"))
+    Private ReadOnly mvType As String = TestDb.UniqueTag("M")
+    Private ReadOnly mvDay As Date = New Date(1950, 1, 1).AddDays(New Random().Next(0, 18000))
+    Private ReadOnly mvParams As New Dictionary(Of String, String)
+    Private ReadOnly mvSettings As New Dictionary(Of String, String)
+    Private ReadOnly mvCurDir As String = Environment.CurrentDirectory
+
+    Public Sub New()
+        TestDb.EnsureOpen()
+        Directory.CreateDirectory(Path.Combine(mvDir, "C:", "BK35_SD"))
+        Directory.CreateDirectory(DatDir)
+        Environment.CurrentDirectory = mvDir
+        For Each ls As String In {"matio", "matorder"}
+            goFC.Execute("DELETE FROM " & ls & " WHERE " & If(ls = "matio", "opdate", "orderdate") & " BETWEEN " &
+                         goFC.QuotDate(mvDay.AddDays(-3)) & " AND " & goFC.QuotDate(mvDay.AddDays(3)))
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.CurrentDirectory = mvCurDir
+        Try
+            Directory.Delete(mvDir, True)
+        Catch ex As IOException
+        End Try
+        For Each lp In mvParams
+            goFC.SetParamValue(lp.Key, lp.Value)
+        Next
+        For Each lp In mvSettings
+            If lp.Value Is Nothing Then
+                Try
+                    DeleteSetting(lp.Key.Split("\"c)(0), lp.Key.Split("\"c)(1), lp.Key.Split("\"c)(2))
+                Catch ex As Exception
+                End Try
+            Else
+                SaveSetting(lp.Key.Split("\"c)(0), lp.Key.Split("\"c)(1), lp.Key.Split("\"c)(2), lp.Value)
+            End If
+        Next
+        goFC.Execute("DELETE FROM matlist WHERE mattype = " & QuotStr(mvType))
+        goFC.Execute("DELETE FROM xxcode WHERE dscp = " & QuotStr(mvType) & " OR code = " & QuotStr(mvType))
+        goFC.Execute("DELETE FROM matio WHERE matname LIKE " & QuotStr(mvType & "%"))
+        goFC.Execute("DELETE FROM matorder WHERE matname LIKE " & QuotStr(mvType & "%"))
+    End Sub
+
+    ''' <summary>The folder of the order and delivery files: DAT beside the program's folder.</summary>
+    Private Shared ReadOnly Property DatDir As String
+        Get
+            Return Path.GetFullPath(Path.Combine(App.Path, "..", "DAT"))
+        End Get
+    End Property
+
+    ''' <summary>A parameter (xxPARAM) for this test; the old value comes back after it.</summary>
+    Private Sub SetParam(ByVal psName As String, ByVal psValue As String)
+        If Not mvParams.ContainsKey(psName) Then mvParams(psName) = goFC.Param(psName, "")
+        goFC.SetParamValue(psName, psValue)
+    End Sub
+
+    ''' <summary>A registry setting for this test; the old value comes back after it.</summary>
+    Private Sub SetSetting(ByVal psApp As String, ByVal psSection As String, ByVal psKey As String, ByVal psValue As String)
+        Dim lsKey As String = psApp & "\" & psSection & "\" & psKey
+        If Not mvSettings.ContainsKey(lsKey) Then
+            Dim ls As String = GetSetting(psApp, psSection, psKey, vbNullChar)
+            mvSettings(lsKey) = If(ls = vbNullChar, Nothing, ls)
+        End If
+        SaveSetting(psApp, psSection, psKey, psValue)
+    End Sub
+
+    ''' <summary>The start as the program makes it (My.Application's Startup), from the test's folder.</summary>
+    Private Sub Start(Optional ByVal psExtra As String = "")
+        File.WriteAllText(Path.Combine(mvDir, "AP217.ini"), "[PARAM]" & vbCrLf & "GCNT=" & TestDb.CntStr & vbCrLf &
+                          "Calendar=yyyy/MM/dd" & vbCrLf & "UserID=U01" & vbCrLf & "StoreID=S01" & vbCrLf & psExtra)
+        Dim loApp As Object = Activator.CreateInstance(GetType(AP217.My.MyApplication), True)
+        loApp.GetType().GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(loApp, {Nothing, Nothing})
+    End Sub
+
+    ''' <summary>Starts, sets the business day and the mode, and shows the main form.</summary>
+    Private Function OpenMain(Optional ByVal psMode As String = "N", Optional ByVal psExtra As String = "") As fmMain
+        SetParam("ShiftMatRpt", psMode)
+        SetParam("LastOrderTime", "")
+        Start(psExtra)
+        gOPDate = DayText(0)
+        SetSetting("AP7", "AP217", "chkUseBKMatIO", "Y")
+        Dim frm As New fmMain
+        frm.Show()
+        frm.txtMatType.Text = mvType
+        frm.txtOPDate.Text = DayText(0)
+        Return frm
+    End Function
+
+    ''' <summary>The test's business day plus piDays, as the screens show it.</summary>
+    Private Function DayText(ByVal piDays As Integer) As String
+        Return mvDay.AddDays(piDays).ToString("yyyy/MM/dd")
+    End Function
+
+    ''' <summary>A material of the test's type: number, name (the test's type and psName), unit, price.</summary>
+    Private Function Mat(ByVal psName As String) As String
+        Return mvType & psName
+    End Function
+
+    Private Sub AddMat(ByVal psNo As String, ByVal psName As String, ByVal psUnit As String, ByVal pnPrice As Decimal, Optional ByVal psRemark As String = "")
+        goFC.Execute("INSERT INTO matlist (mattype, matno, matname, matunit, matprice, remark) VALUES (" & QuotStr(mvType) & ", " &
+                     QuotStr(psNo) & ", " & QuotStr(Mat(psName)) & ", " & QuotStr(psUnit) & ", " & pnPrice & ", " & QuotStr(psRemark) & ")")
+    End Sub
+
+    Private Sub AddIO(ByVal piDays As Integer, ByVal psNo As String, ByVal psName As String, ByVal pnIn As Decimal, Optional ByVal psIONo As String = "",
+                      Optional ByVal psMatType As String = Nothing)
+        goFC.Execute("INSERT INTO matio (opdate, mationo, matno, matname, mattype, matunit, matprice, inqty, storeid) VALUES (" &
+                     goFC.QuotDate(DayText(piDays)) & ", " & QuotStr(psIONo) & ", " & QuotStr(psNo) & ", " & QuotStr(Mat(psName)) & ", " &
+                     QuotStr(If(psMatType, mvType)) & ", 'kg', 10, " & pnIn & ", 'S01')")
+    End Sub
+
+    Private Function Rows(ByVal psSQL As String) As List(Of String)
+        Dim ll As New List(Of String)
+        Dim lrs As FitsRS = goFC.Execute(psSQL)
+        Do Until lrs.EOF
+            Dim ls As New List(Of String)
+            For i As Integer = 0 To lrs.FieldCount - 1
+                ls.Add(lrs(i))
+            Next
+            ll.Add(String.Join("|", ls))
+            lrs.MoveNext()
+        Loop
+        Return ll
+    End Function
+
+    Private Function GridRow(ByVal poGrid As C1FlexGridClassic, ByVal piCol As Integer, ByVal psText As String) As Integer
+        For i As Integer = 1 To poGrid.Rows - 1
+            If CStr(poGrid(i, piCol)) = psText Then Return i
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>A tap on a grid cell: the mouse pressed and let go on it, then the grid's Click.</summary>
+    Private Shared Sub Tap(ByVal poGrid As C1FlexGridClassic, ByVal piRow As Integer, ByVal piCol As Integer)
+        poGrid.TopRow = piRow
+        Dim dgv As DataGridView = CType(poGrid.Controls(0), DataGridView)
+        Dim lr As Rectangle = dgv.GetCellDisplayRectangle(piCol, piRow, False)
+        Dim le As New MouseEventArgs(MouseButtons.Left, 1, lr.X + lr.Width \ 2, lr.Y + lr.Height \ 2, 0)
+        For Each ls As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(ls, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {le})
+        Next
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Ticks or clears an option of the settings tab (kept in the registry); the old setting comes back after the test.</summary>
+    Private Sub SetOption(ByVal poChk As CheckBox, ByVal pbOn As Boolean)
+        SetSetting("AP7", "AP217", poChk.Name, If(pbOn, "Y", "N"))
+        poChk.Checked = pbOn
+    End Sub
+
+    ''' <summary>The messages the program showed (frmMsg), each answered with OK.</summary>
+    Private ReadOnly mvMsgs As New List(Of String)
+
+    Private Sub Msg(ByVal f As AP217.frmMsg)
+        mvMsgs.Add(f.lblText.Text)
+        f.cmdOK.PerformClick()
+    End Sub
+
+    Private Shared Sub Key(ByVal f As AP217.frmNumKey, ByVal psValue As String)
+        f.txtValue.Text = psValue
+        f.cmdOK.PerformClick()
+    End Sub
+
+    Private Shared Sub DoubleClick(ByVal poCtl As Control)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(poCtl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The lines of the report last printed (ReportUp.html): a paragraph's text, or a table row's cells joined by "|".</summary>
+    Private Function Report() As List(Of String)
+        Dim ls As String = File.ReadAllText(Path.Combine(mvDir, "ReportUp.html"))
+        Return Text.RegularExpressions.Regex.Matches(ls, "<p[^>]*>(.*?)</p>|<tr>(.*?)</tr>", Text.RegularExpressions.RegexOptions.Singleline).Cast(Of Text.RegularExpressions.Match)().
+            Select(Function(m) If(m.Groups(1).Success, m.Groups(1).Value, String.Join("|", Text.RegularExpressions.Regex.Matches(m.Groups(2).Value, "<t[dh][^>]*>(.*?)</t[dh]>").
+            Cast(Of Text.RegularExpressions.Match)().Select(Function(c) c.Groups(1).Value)))).Select(Function(x) Net.WebUtility.HtmlDecode(x)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub Start_OpensTheMainFormOnTheDatabase()
+        SetParam("ShiftMatRpt", "n")
+        SetParam("LastOrderTime", "17:30")
+        Start()
+        Using frm As New fmMain
+            frm.Show()
+            Assert.Equal("進貨入庫作業", frm.lblTitle.Text)
+            Assert.Equal("U01", frm.lblMode.Text)
+            Assert.Equal("S01", gStoreID)
+            Assert.Equal(goFC.Param("OPDate", ""), frm.txtOPDate.Text)
+            Assert.Equal("最後訂購時間:17:30", frm.lblLastOrderTime.Text)
+            Assert.Equal("17:30", frm.lblLastOrderTime.Tag)
+            Assert.Equal(Today.AddDays(1).ToString("yyyy/MM/dd"), frm.txtOrderDate.Text)
+            Assert.False(frm.cmdQuery.Visible)
+            Assert.Contains("AP217: U.220929", File.ReadAllText(gLOGFile))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Orders_LoadEditAndSave_AutoReceiveCopiesThemIntoMATIO()
+        AddMat("01", "A", "kg", 12.5D)
+        AddMat("02", "B", "box", 20, "*6")
+        AddMat("03", "C", "pc", 1, "X")
+        goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty, remark) VALUES (" & goFC.QuotDate(DayText(2)) & ", '1', '02', " & QuotStr(Mat("B")) & ", 4, 'r')")
+        Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+            SetOption(frm.chkAutoIO, True)
+            SetOption(frm.chkDDMOSend, False)
+            frm.txtOrderDate.Text = DayText(2)
+            frm.cmdOrder.PerformClick()
+            Dim fg As C1FlexGridClassic = frm.fgOrder
+            Assert.Equal(3, fg.Rows)
+            Dim liRowA As Integer = GridRow(fg, 1, Mat("A"))
+            Dim liRowB As Integer = GridRow(fg, 1, Mat("B"))
+            Assert.Equal("4", CStr(fg(liRowB, 5)))
+            Assert.Equal("r", CStr(fg(liRowB, 6)))
+            Assert.Equal("訂貨單位*6box", CStr(fg(liRowB, 4)))
+            Assert.Equal("訂貨金額: 80", frm.lblMsg.Text)
+            Assert.Equal(DayText(2), frm.txtOrderDate1.Text)
+
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "3"))
+            Tap(fg, liRowA, 5)
+            Assert.Equal("3", CStr(fg(liRowA, 5)))
+            Assert.Equal("37.5", CStr(fg(liRowA, 7)))
+            Assert.True(fg.StartEditing(liRowB, 5))
+            fg.EditText = "6"
+            Assert.True(fg.FinishEditing())
+            Assert.Equal("120", CStr(fg(liRowB, 7)))
+
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdSaveOrder.PerformClick()
+            Assert.Equal({"進貨日期:" & DayText(2) & " " & mvType}, mvMsgs.ToArray())
+            Assert.Equal({"01|" & Mat("A") & "|3||" & mvDay.AddDays(2).ToString("yyyyMMdd"), "02|" & Mat("B") & "|6|r|" & mvDay.AddDays(2).ToString("yyyyMMdd")},
+                         Rows("SELECT matno, matname, qty, remark, orderno FROM matorder WHERE orderdate = " & goFC.QuotDate(DayText(2)) & " ORDER BY matno").ToArray())
+            Assert.Equal({"01|" & Mat("A") & "|3|" & mvType & "|kg|12.5", "02|" & Mat("B") & "|6|" & mvType & "|box|20"},
+                         Rows("SELECT matno, matname, inqty, mattype, matunit, matprice FROM matio WHERE opdate = " & goFC.QuotDate(DayText(2)) & " ORDER BY matno").ToArray())
+            Assert.Equal(EditableSettings.flexEDNone, fg.Editable)
+        End Using
+    End Sub
+
+    ''' <summary>The settings of head office's FTP host: the test's server.</summary>
+    Private Shared Function FtpIni(ByVal poFtp As TestHost) As String
+        Return "AP7Host=127.0.0.1" & vbCrLf & "FTPPort=" & poFtp.Port & vbCrLf & "FTPLoginID=ftpuser" & vbCrLf & "FTPLoginPWD=ftppwd" & vbCrLf & "BKFTPDir=" & vbCrLf
+    End Function
+
+    <Fact>
+    Public Sub SendToHeadOffice_UploadsTheDaysOrdersAsTheDDMOFile()
+        For Each ls As String() In {({"A", "3", "01"}), ({"B", "6", "02"})}
+            goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty, remark) VALUES (" & goFC.QuotDate(DayText(2)) & ", 'N1', " &
+                         QuotStr(ls(2)) & ", " & QuotStr(Mat(ls(0))) & ", " & ls(1) & ", 'r" & ls(0) & "')")
+        Next
+        Using ftp As TestHost = TestHost.Ftp(Path.Combine(mvDir, "ftp")), frm As fmMain = OpenMain("N", FtpIni(ftp)), dlg As New Dialogs()
+            SetOption(frm.chkDDMOmatno, True)
+            frm.txtOrderDate.Text = DayText(2)
+            Dim lsName As String = "DDMO" & mvDay.AddDays(2).ToString("yyyyMMdd") & "_S01.txt"
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdSendBHQ.PerformClick()
+            Assert.Equal({"傳送訂貨檔完成:" & lsName}, mvMsgs.ToArray())
+            Assert.Equal({"storeid,orderdate,orderno,matname,qty,matno", "S01," & DayText(2) & ",N1," & Mat("A") & ",3,01", "S01," & DayText(2) & ",N1," & Mat("B") & ",6,02"},
+                         File.ReadAllLines(Path.Combine(ftp.Folder, lsName)))
+            Assert.False(File.Exists(Path.Combine(DatDir, lsName)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintOrders_A4PreviewAndReceiptPrinter()
+        AddMat("01", "A", "kg", 12.5D, "*6")
+        AddMat("02", "B", "box", 20)
+        For Each ls As String() In {({"A", "3", "01", "ra"}), ({"B", "0", "02", "rb"})}
+            goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty, remark) VALUES (" & goFC.QuotDate(DayText(2)) & ", 'N1', " &
+                         QuotStr(ls(2)) & ", " & QuotStr(Mat(ls(0))) & ", " & ls(1) & ", " & QuotStr(ls(3)) & ")")
+        Next
+        Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+            SetOption(frm.chkTM88, False)
+            frm.txtOrderDate.Text = DayText(2)
+            frm.cmdOrder.PerformClick()
+            dlg.Answer(Of AP217.frmPrint)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrintOrder.PerformClick()
+            Dim ls As List(Of String) = Report()
+            Assert.Equal({"  店  別: S01", "  訂貨日: " & DayText(2), "物料名|編號||數量|備註說明|", Mat("A") & "|01|kg|3|ra|*6"}, ls.ToArray())
+
+            SetSetting("BK3", "KP", "CPrinter", "PDF")
+            SetOption(frm.chkTM88, True)
+            dlg.Answer(Of AP217.frmVSPBlank)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrintOrder.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal({"店  別: S01", "訂貨日: " & DayText(2), "物料名||數量|備註說明", Mat("A") & "|kg|3|ra"}, Report().ToArray())
+        End Using
+    End Sub
+
+End Class
