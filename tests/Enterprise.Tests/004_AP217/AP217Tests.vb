@@ -171,6 +171,16 @@ Public Class AP217Tests
         f.cmdOK.PerformClick()
     End Sub
 
+    ''' <summary>The file the save dialog was answered with: its own file name, in the test's folder.</summary>
+    Private mvSaved As String = ""
+
+    Private Sub SaveAs(ByVal f As Form)
+        Dim lo As ComboBox = f.Controls.OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith(".CSV"))
+        mvSaved = Path.Combine(mvDir, lo.Text)
+        lo.Text = mvSaved
+        CType(f.AcceptButton, Button).PerformClick()
+    End Sub
+
     Private Shared Sub Key(ByVal f As AP217.frmNumKey, ByVal psValue As String)
         f.txtValue.Text = psValue
         f.cmdOK.PerformClick()
@@ -295,6 +305,48 @@ Public Class AP217Tests
             frm.cmdPrintOrder.PerformClick()
             Assert.Equal(0, dlg.Pending)
             Assert.Equal({"店  別: S01", "訂貨日: " & DayText(2), "物料名||數量|備註說明", Mat("A") & "|kg|3|ra"}, Report().ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Orders_ExportSearchAndScroll()
+        For i As Integer = 1 To 30
+            AddMat(i.ToString("00"), "N" & i, "kg", 2, If(i = 7, "", ""))
+        Next
+        goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty, remark) VALUES (" & goFC.QuotDate(DayText(2)) & ", 'N1', '07', " &
+                     QuotStr(Mat("N7")) & ", 5, 'find me')")
+        Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+            frm.txtOrderDate.Text = DayText(2)
+            frm.cmdOrder.PerformClick()
+            Dim fg As C1FlexGridClassic = frm.fgOrder
+            dlg.Answer("DialogForm", AddressOf SaveAs)
+            frm.cmdSaveFGOrder.PerformClick()
+            Assert.EndsWith("訂貨記錄_" & mvDay.AddDays(2).ToString("yyyyMMdd") & ".CSV", mvSaved)
+            Dim ls As String() = File.ReadAllLines(mvSaved, Text.Encoding.Default)
+            Assert.Equal(",,,S01", ls(0))
+            Assert.Equal("物料編號,物料名稱,單位,單價,說明,訂貨量,備 註,金 額,異動日期", ls(1))
+            Assert.StartsWith("07," & Mat("N7") & ",kg,2,,5,find me,10,", ls(8))
+            Assert.Equal(",訂貨總金額,10,", ls(32))
+
+            dlg.Answer(Of AP217.frmANumKey)(Sub(f)
+                                                f.txtValue.Text = "find"
+                                                f.cmdOK.PerformClick()
+                                            End Sub)
+            DoubleClick(frm.txtQryText2)
+            Assert.Equal("find", frm.txtQryText2.Text)
+            Assert.Equal(7, fg.Row)
+            Assert.Equal("備註欄:find Row:7", frm.lblMsg.Text)
+            frm.txtQryText2.Text = Mat("N12")
+            Assert.Equal(12, fg.Row)
+            frm.txtQryText2.Text = "29"
+            Assert.Equal("MatNo:29 Row:29", frm.lblMsg.Text)
+            frm.txtQryText2.Text = "nothing like it"
+            Assert.Equal(1, fg.Row)
+            frm.cmdDown2.PerformClick()
+            frm.cmdDown2.PerformClick()
+            Assert.Equal(3, fg.TopRow)
+            frm.cmdUP2.PerformClick()
+            Assert.Equal(2, fg.TopRow)
         End Using
     End Sub
 
