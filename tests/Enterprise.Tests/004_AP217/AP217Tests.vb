@@ -89,9 +89,9 @@ Public Class AP217Tests
     End Sub
 
     ''' <summary>Starts, sets the business day and the mode, and shows the main form.</summary>
-    Private Function OpenMain(Optional ByVal psMode As String = "N", Optional ByVal psExtra As String = "") As fmMain
+    Private Function OpenMain(Optional ByVal psMode As String = "N", Optional ByVal psExtra As String = "", Optional ByVal psLastOrderTime As String = "") As fmMain
         SetParam("ShiftMatRpt", psMode)
-        SetParam("LastOrderTime", "")
+        SetParam("LastOrderTime", psLastOrderTime)
         Start(psExtra)
         gOPDate = DayText(0)
         SetSetting("AP7", "AP217", "chkUseBKMatIO", "Y")
@@ -348,6 +348,90 @@ Public Class AP217Tests
             frm.cmdUP2.PerformClick()
             Assert.Equal(2, fg.TopRow)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Orders_TheDateMustFollowTheBusinessDay_AfterTheCutOffNotTheNextDay()
+        AddMat("01", "A", "kg", 1)
+        Using frm As fmMain = OpenMain("N", "", "00:00"), dlg As New Dialogs()
+            SetOption(frm.chkCheckType, False)
+            For Each liDay As Integer In {0, 1, 2}
+                frm.txtOrderDate.Text = DayText(liDay)
+                If liDay < 2 Then dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+                frm.cmdOrder.PerformClick()
+            Next
+            Assert.Equal({"訂貨日期要大於營業日", "訂貨時間要不能超過:最後訂購時間:00:00"}, mvMsgs.ToArray())
+            Assert.Equal(DayText(2), frm.txtOrderDate1.Text)
+            Assert.Equal(2, frm.fgOrder.Rows)
+
+            SetOption(frm.chkCheckType, True)
+            frm.TabPage.SelectedIndex = 0
+            frm.txtMatType.Text = ""
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdOrder.PerformClick()
+            Assert.Equal("請指定類別", mvMsgs.Last())
+        End Using
+        Using frm As fmMain = OpenMain("Y"), dlg As New Dialogs()
+            frm.txtOrderDate.Text = DayText(2)
+            frm.txtShiftID.Text = ""
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdOrder.PerformClick()
+            Assert.Equal("請指定班別", mvMsgs.Last())
+            Assert.Equal(1, frm.fgOrder.Rows)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Receiving_LoadEditAndSave_RebuildsThePastDaysFileAndBacksItUp()
+        AddMat("01", "A", "kg", 10)
+        AddMat("02", "B", "box", 5, "*12")
+        AddIO(0, "01", "A", 2)
+        goFC.Execute("UPDATE matio SET remark = 'old' WHERE matname = " & QuotStr(Mat("A")))
+        For Each ls As String() In {({"A", "3", "01"}), ({"B", "4", "02"})}
+            goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty) VALUES (" & goFC.QuotDate(DayText(0)) & ", " &
+                         QuotStr(mvDay.ToString("yyyyMMdd")) & ", " & QuotStr(ls(2)) & ", " & QuotStr(Mat(ls(0))) & ", " & ls(1) & ")")
+        Next
+        Dim lsDD As String = "DD" & mvDay.ToString("yyyyMMdd") & "_S01.TXT"
+        Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+            SetOption(frm.chkMatIOAdd, True)
+            gOPDate = DayText(1)
+            frm.cmdExec.PerformClick()
+            Dim fg As C1FlexGridClassic = frm.fgEdit
+            Assert.Equal(3, fg.Rows)
+            Dim liRowA As Integer = GridRow(fg, 1, Mat("A"))
+            Dim liRowB As Integer = GridRow(fg, 1, Mat("B"))
+            Assert.Equal({"01", Mat("A"), "kg", "3", "2", "0", "0", "0", "old", "10"}, Enumerable.Range(0, 10).Select(Function(c) CStr(fg(liRowA, c))).ToArray())
+            Assert.Equal("入庫單位*12box", CStr(fg(liRowB, 8)))
+            Assert.Equal("訂貨金額: 50, 進貨金額: 20", frm.lblMsg.Text)
+
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "5"))
+            Tap(fg, liRowA, 4)
+            Assert.Equal("7", CStr(fg(liRowA, 4)))
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "1"))
+            dlg.Answer(Of AP217.frmCombo)(Sub(f)
+                                              f.fgCode.Row = GridRow(f.fgCode, 0, "S01")
+                                              f.cmdOK.PerformClick()
+                                          End Sub)
+            Tap(fg, liRowB, 5)
+            Assert.Equal("1", CStr(fg(liRowB, 5)))
+            Assert.Equal("本店", CStr(fg(liRowB, 8)))
+            Assert.True(fg.StartEditing(liRowA, 9))
+            fg.EditText = "11"
+            Assert.True(fg.FinishEditing())
+            Assert.Equal("11", goFC.Execute("SELECT matprice FROM matlist WHERE matname = " & QuotStr(Mat("A")))(0))
+
+            frm.cmdAddNew.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal({"|01|7|0|old|11|" & mvType, "|02|0|1|本店|5|" & mvType},
+                         Rows("SELECT mationo, matno, inqty, sinqty, remark, matprice, mattype FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY matno").ToArray())
+            Assert.Equal(EditableSettings.flexEDNone, fg.Editable)
+            Assert.Equal("重轉DD檔完成: " & DayText(0), frm.lblMsg.Text)
+            Dim lsRows As String() = File.ReadAllLines(Path.Combine(DatDir, lsDD), Text.Encoding.Default)
+            Assert.Contains("TABLECSV_MATIO", lsRows)
+            Assert.Contains(lsRows, Function(l) l.Contains("," & Mat("B") & ","))
+            Assert.Equal(lsRows, File.ReadAllLines(Path.Combine(mvDir, "C:", "BK35_SD", lsDD), Text.Encoding.Default))
+        End Using
+        File.Delete(Path.Combine(DatDir, lsDD))
     End Sub
 
 End Class
