@@ -306,8 +306,8 @@ ErrorHandler:
                 vSQL = vSQL & " where opdate = " & goFC.QuotDate(vOPDate)
                 vSQL = vSQL & "  And Mationo = " & QuotStr(vMatIONo, False)
                 RS = goFC.Execute(vSQL, 0)
-                If RS.EOF = False Then
-                    vMatIOnoList = vMatIOnoList & Chr(iStep)
+                If RS.EOF = False And vMatIOnoList <> vMatIONo Then
+                    vMatIONo = LeftFS(vMatIONo, 11) & Chr(iStep)
                     iStep = iStep + 1
                 Else
                     Exit Do
@@ -398,12 +398,13 @@ ErrorHandler:
             vSQL = vSQL & " FROM MATORDER "
             vSQL = vSQL & " WHERE MatName = " & QuotStr(vMatName, False)
             vSQL = vSQL & "  AND OrderDate = " & goFC.QuotDate(vOPDate)
-            ' Orders are narrowed by OrderNo only for Y and M. In mode S, every order of the date
-            ' for this name can match, and the first one supplies the ordered quantity.
+            ' Orders are narrowed by OrderNo only for Y and M (M saves them under the date as
+            ' yyyyMMdd). In mode S, every order of the date for this name can match, and the first
+            ' one supplies the ordered quantity.
             If mvShiftMatRpt = "Y" Then _
                 vSQL = vSQL & "  AND OrderNo = " & QuotStr(txtShiftID.Text, False)
             If mvShiftMatRpt = "M" Then _
-                vSQL = vSQL & "  AND OrderNo = " & QuotStr(txtMatTime.Text, False)
+                vSQL = vSQL & "  AND OrderNo = " & QuotStr(FormatFS(vOPDate, "yyyyMMdd"), False)
 
             SO = goFC.Execute(vSQL, 0)
             If SO.EOF = False Then

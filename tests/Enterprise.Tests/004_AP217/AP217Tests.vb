@@ -181,6 +181,12 @@ Public Class AP217Tests
         CType(f.AcceptButton, Button).PerformClick()
     End Sub
 
+    ''' <summary>Answers the pick list (frmCombo) with the row whose first cell is psText.</summary>
+    Private Shared Sub Pick(ByVal f As AP217.frmCombo, ByVal psText As String, Optional ByVal piCol As Integer = 0)
+        f.fgCode.Row = Enumerable.Range(0, f.fgCode.Rows).First(Function(r) CStr(f.fgCode(r, piCol)) = psText)
+        f.cmdOK.PerformClick()
+    End Sub
+
     Private Shared Sub Key(ByVal f As AP217.frmNumKey, ByVal psValue As String)
         f.txtValue.Text = psValue
         f.cmdOK.PerformClick()
@@ -432,6 +438,82 @@ Public Class AP217Tests
             Assert.Equal(lsRows, File.ReadAllLines(Path.Combine(mvDir, "C:", "BK35_SD", lsDD), Text.Encoding.Default))
         End Using
         File.Delete(Path.Combine(DatDir, lsDD))
+    End Sub
+
+    <Fact>
+    Public Sub Receiving_ModeM_PicksABatch_ExistingOneOrANewOne()
+        AddMat("01", "A", "kg", 10)
+        Dim lsBatch As String = mvDay.ToString("yyMMdd") & "-0900"
+        AddIO(0, "01", "A", 2, lsBatch)
+        goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty) VALUES (" & goFC.QuotDate(DayText(0)) & ", " &
+                     QuotStr(mvDay.ToString("yyyyMMdd")) & ", '01', " & QuotStr(Mat("A")) & ", 3)")
+        Using frm As fmMain = OpenMain("M"), dlg As New Dialogs()
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, lsBatch))
+            frm.cmdExec.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal(lsBatch, frm.txtMatTime.Text)
+            Assert.Equal({"3", "2"}, {CStr(frm.fgEdit(1, 3)), CStr(frm.fgEdit(1, 4))})
+            frm.fgEdit(1, 4) = 6
+            frm.cmdAddNew.PerformClick()
+            Assert.Equal({lsBatch & "|6"}, Rows("SELECT mationo, inqty FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0))).ToArray())
+
+            frm.TabPage.SelectedIndex = 0
+            frm.fgEdit.Rows = 1
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, lsBatch))
+            frm.cmdQuery.PerformClick()
+            Assert.Equal("6", CStr(frm.fgEdit(1, 4)))
+
+            frm.TabPage.SelectedIndex = 0
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, "新增批次"))
+            frm.cmdExec.PerformClick()
+            Assert.Matches("^" & mvDay.ToString("yyMMdd") & "-\d{4}$", frm.txtMatTime.Text)
+            Assert.Equal({"3", "0"}, {CStr(frm.fgEdit(1, 3)), CStr(frm.fgEdit(1, 4))})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Receiving_ModesYAndS_ShiftOrSupplierBatch_QueryShowsItAgain()
+        AddMat("01", "A", "kg", 10)
+        AddIO(0, "01", "A", 2, "A1")
+        AddIO(0, "01", "A", 4, "S-1", "廠商1")
+        AddIO(0, "01", "A", 9, "S-2", "other")
+        Using frm As fmMain = OpenMain("Y"), dlg As New Dialogs()
+            frm.txtShiftID.Text = "A1"
+            frm.cmdExec.PerformClick()
+            Assert.Equal("A1", frm.txtMatTime.Text)
+            Assert.Equal("2", CStr(frm.fgEdit(1, 4)))
+            frm.fgEdit(1, 4) = 3
+            frm.cmdAddNew.PerformClick()
+            frm.TabPage.SelectedIndex = 0
+            frm.fgEdit.Rows = 1
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, "A1"))
+            frm.cmdQuery.PerformClick()
+            Assert.Equal("3", CStr(frm.fgEdit(1, 4)))
+        End Using
+        Using frm As fmMain = OpenMain("S"), dlg As New Dialogs()
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdExec.PerformClick()
+            Assert.Equal({"需指定廠商代號"}, mvMsgs.ToArray())
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, "P01"))
+            DoubleClick(frm.txtSuppID)
+            Assert.Equal("廠商1", frm.txtSuppID.Text)
+            dlg.Answer(Of AP217.frmCombo)(Sub(f)
+                                              Assert.Equal({"新增批次", "S-1"}, Enumerable.Range(0, f.fgCode.Rows).Select(Function(r) CStr(f.fgCode(r, 0))).ToArray())
+                                              Pick(f, "S-1")
+                                          End Sub)
+            frm.cmdExec.PerformClick()
+            Assert.Equal("4", CStr(frm.fgEdit(1, 4)))
+            frm.fgEdit(1, 9) = 12
+            frm.cmdAddNew.PerformClick()
+            Assert.Equal({"A1|3|" & mvType & "|10", "S-1|4|廠商1|12", "S-2|9|other|10"},
+                         Rows("SELECT mationo, inqty, mattype, matprice FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo").ToArray())
+            frm.TabPage.SelectedIndex = 0
+            frm.fgEdit.Rows = 1
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, "S-2", 1))
+            frm.cmdQuery.PerformClick()
+            Assert.Equal("other", frm.lblSuppID.Text)
+            Assert.Equal("9", CStr(frm.fgEdit(1, 4)))
+        End Using
     End Sub
 
 End Class
