@@ -516,4 +516,58 @@ Public Class AP217Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Receiving_PrintA4AndReceiptPrinter_ExportAndSearch()
+        For i As Integer = 1 To 25
+            AddMat(i.ToString("00"), "N" & i, "kg", 2)
+        Next
+        AddIO(0, "03", "N3", 5)
+        AddIO(0, "04", "N4", 0)
+        goFC.Execute("UPDATE matio SET remark = 'note', soutqty = 1 WHERE matname = " & QuotStr(Mat("N3")))
+        Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+            SetOption(frm.chkTM88, False)
+            SetOption(frm.chkCustLabel_3, False)
+            frm.cmdExec.PerformClick()
+            dlg.Answer(Of AP217.frmPrint)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrint.PerformClick()
+            Dim ls As List(Of String) = Report()
+            Assert.Equal("  日期: " & DayText(0), ls(0))
+            Assert.Equal("編號|品名|類別|進貨|轉入|轉出|損耗|備註說明", ls(1))
+            Assert.StartsWith("03|" & Mat("N3") & "|" & mvType & "|5|0|1|0|note", ls(2))
+            Assert.Equal(4, ls.Count)
+
+            SetSetting("BK3", "KP", "CPrinter", "PDF")
+            SetOption(frm.chkTM88, True)
+            SetOption(frm.chkSkipIdleMat, True)
+            SetOption(frm.chkT88remark, True)
+            dlg.Answer(Of AP217.frmVSPBlank)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrint.PerformClick()
+            Assert.Equal({"出入庫明細表", "  日期: " & DayText(0), "品名|進貨|轉入|轉出|損耗", Mat("N3") & "|5|0|1|0", "note||||"}, Report().ToArray())
+
+            dlg.Answer("DialogForm", AddressOf SaveAs)
+            frm.cmdSaveFGEdit.PerformClick()
+            Assert.EndsWith("出入庫記錄_" & mvDay.ToString("yyyyMMdd") & ".CSV", mvSaved)
+            Dim lsCsv As String() = File.ReadAllLines(mvSaved)
+            Assert.Equal(26, lsCsv.Length)
+            Assert.StartsWith("物料編號,物料名稱,單位,訂貨,入庫量,轉入,轉出,損耗,備註,單 價", lsCsv(0))
+            Assert.StartsWith("03," & Mat("N3") & ",kg,0,5,0,1,0,note,", lsCsv(3))
+
+            frm.txtQryText.Text = Mat("N2")
+            Assert.Equal(2, frm.fgEdit.Row)
+            frm.cmdNextS.PerformClick()
+            Assert.Equal(20, frm.fgEdit.Row)
+            frm.txtQryText.Text = "note"
+            Assert.Equal(1, frm.fgEdit.Row)
+            frm.cmdNextS.PerformClick()
+            Assert.Equal(3, frm.fgEdit.Row)
+            Assert.Equal("備註欄:note Row:3", frm.lblMsg.Text)
+            frm.fgEdit.TopRow = 5
+            frm.cmdDown.PerformClick()
+            Assert.Equal(6, frm.fgEdit.TopRow)
+            frm.cmdUp.PerformClick()
+            frm.cmdUp.PerformClick()
+            Assert.Equal(4, frm.fgEdit.TopRow)
+        End Using
+    End Sub
+
 End Class
