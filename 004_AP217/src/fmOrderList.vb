@@ -158,12 +158,12 @@ ErrorHandler:
         End If
 
         ' The delete runs before any insert, so confirming again replaces that day's receipts
-        ' instead of adding duplicates. In shift mode "Y" only the current shift's records are
-        ' removed. Otherwise the whole day is removed.
+        ' instead of adding duplicates. In modes "Y", "M" and "S" only the records of the key
+        ' written below (shift or batch) are removed. Otherwise the whole day is removed.
         vSQL = "Delete from matio "
         vSQL = vSQL & " Where OPDate = " & goFC.QuotDate(tmpOPDate)
-        If mvShiftMatRpt = "Y" Then
-            vSQL = vSQL & " And mationo = " & QuotStr(mvShiftID)
+        If mvShiftMatRpt = "Y" Or mvShiftMatRpt = "M" Or mvShiftMatRpt = "S" Then
+            vSQL = vSQL & " And mationo = " & QuotStr(tmpMatIONo)
         End If
         Call goFC.Execute(vSQL)
 

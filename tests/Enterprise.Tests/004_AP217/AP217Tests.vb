@@ -570,4 +570,43 @@ Public Class AP217Tests
         End Using
     End Sub
 
+    ''' <summary>Head office's delivery file MO&lt;date&gt;.txt of the test's day on the test's FTP server: store, date, name, quantity, shift.</summary>
+    Private Function MOFile(ByVal poFtp As TestHost, ByVal ParamArray psLines() As String) As String
+        Dim lsName As String = "MO" & mvDay.ToString("yyyyMMdd") & ".txt"
+        File.WriteAllLines(Path.Combine(poFtp.Folder, lsName), psLines, Text.Encoding.Default)
+        Return Path.Combine(DatDir, lsName)
+    End Function
+
+    <Fact>
+    Public Sub DeliveryFile_FetchedByFTP_QuantityFixed_ConfirmedIntoMATIO()
+        AddMat("01", "A", "kg", 10)
+        AddMat("02", "B", "box", 5)
+        Dim lsBatch As String = mvDay.ToString("yyMMdd") & "-0900"
+        AddIO(0, "01", "A", 2, lsBatch)
+        Using ftp As TestHost = TestHost.Ftp(Path.Combine(mvDir, "ftp")), frm As fmMain = OpenMain("M", FtpIni(ftp)), dlg As New Dialogs()
+            Dim lsLocal As String = MOFile(ftp, """S01""," & DayText(0) & "," & Mat("A") & ",3,", "S02," & DayText(0) & "," & Mat("A") & ",8,",
+                                           "S01," & DayText(0) & "," & Mat("B") & ",4,")
+            dlg.Answer(Of AP217.fmOrderList)(Sub(f) f.BeginInvoke(Sub()
+                                                                      Assert.Equal(DayText(0), f.txtSendDate.Text)
+                                                                      Assert.Equal(DayText(0), f.txtMOInDate.Text)
+                                                                      Assert.Equal(3, f.fgList.Rows)
+                                                                      Assert.Equal({Mat("B"), "4", "4"}, {CStr(f.fgList(2, 0)), CStr(f.fgList(2, 1)), CStr(f.fgList(2, 2))})
+                                                                      f.fgList.Row = 2
+                                                                      f.cmdFixQty.PerformClick()
+                                                                      f.cmdOK.PerformClick()
+                                                                  End Sub))
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f)
+                                               Assert.Equal("4", f.txtValue.Text)
+                                               Key(f, "3.5")
+                                           End Sub)
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdFTPgetMO.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal({"轉入配送資料完成"}, mvMsgs.ToArray())
+            Assert.Equal({mvDay.ToString("yyMMdd") & "-001|01|3|10|" & mvType, mvDay.ToString("yyMMdd") & "-001|02|3.5|5|" & mvType, lsBatch & "|01|2|10|" & mvType},
+                         Rows("SELECT mationo, matno, inqty, matprice, mattype FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo, matno").ToArray())
+            File.Delete(lsLocal)
+        End Using
+    End Sub
+
 End Class
