@@ -187,6 +187,11 @@ Public Class AP217Tests
         f.cmdOK.PerformClick()
     End Sub
 
+    Private Shared Sub PickDay(ByVal f As AP217.frmDate, ByVal pdDate As Date)
+        f.calDate.SetDate(pdDate)
+        f.cmdOK.PerformClick()
+    End Sub
+
     Private Shared Sub Key(ByVal f As AP217.frmNumKey, ByVal psValue As String)
         f.txtValue.Text = psValue
         f.cmdOK.PerformClick()
@@ -607,6 +612,77 @@ Public Class AP217Tests
                          Rows("SELECT mationo, matno, inqty, matprice, mattype FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo, matno").ToArray())
             File.Delete(lsLocal)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryFile_LinesOfOtherStoresAndOtherShiftsAreLeftOut()
+        AddMat("01", "A", "kg", 10)
+        AddIO(0, "01", "A", 2, "B2")
+        Using ftp As TestHost = TestHost.Ftp(Path.Combine(mvDir, "ftp")), frm As fmMain = OpenMain("Y", FtpIni(ftp)), dlg As New Dialogs()
+            Dim lsLocal As String = MOFile(ftp, "S02," & DayText(0) & "," & Mat("A") & ",3,SFTA1")
+            frm.txtShiftID.Text = "A1"
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdFTPgetMO.PerformClick()
+            Assert.Equal({"本日無配送資料"}, mvMsgs.ToArray())
+
+            MOFile(ftp, "S01," & DayText(0) & "," & Mat("A") & ",3,SFTA1", "S01," & DayText(0) & "," & Mat("A") & ",5,SFTB2")
+            dlg.Answer(Of AP217.fmOrderList)(Sub(f) f.BeginInvoke(Sub()
+                                                                      Assert.Equal(2, f.fgList.Rows)
+                                                                      f.cmdOK.PerformClick()
+                                                                  End Sub))
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdFTPgetMO.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal({"A1|3", "B2|2"}, Rows("SELECT mationo, inqty FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo").ToArray())
+            File.Delete(lsLocal)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Pickers_Options_AndLogViewers()
+        AddMat("01", "A", "kg", 10)
+        goFC.Execute("INSERT INTO shift (shiftid, shiftname) VALUES (" & QuotStr(mvType) & ", '晚班')")
+        Try
+            Using frm As fmMain = OpenMain("Y"), dlg As New Dialogs()
+                dlg.Answer(Of AP217.frmDate)(Sub(f)
+                                                 Assert.Equal(mvDay, f.calDate.SelectionStart)
+                                                 PickDay(f, mvDay.AddDays(3))
+                                             End Sub)
+                DoubleClick(frm.txtOrderDate)
+                Assert.Equal(DayText(3), frm.txtOrderDate.Text)
+                dlg.Answer(Of AP217.frmDate)(Sub(f) PickDay(f, mvDay.AddDays(-1)))
+                DoubleClick(frm.txtOPDate)
+                Assert.Equal(DayText(-1), frm.txtOPDate.Text)
+                dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, mvType))
+                DoubleClick(frm.txtShiftName)
+                Assert.Equal({mvType, "晚班"}, {frm.txtShiftID.Text, frm.txtShiftName.Text})
+                SetSetting("AP7", "AP217", "MatType", "")
+                frm.txtMatType.Text = ""
+                dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, mvType))
+                DoubleClick(frm.txtMatType)
+                Assert.Equal(mvType, frm.txtMatType.Text)
+                Assert.Equal(mvType, GetSetting("AP7", "AP217", "MatType"))
+
+                SetOption(frm.chkTM88, False)
+                frm.chkTM88.Checked = True
+                Assert.Equal("Y", GetSetting("AP7", "AP217", "chkTM88"))
+
+                DoubleClick(frm.lblDate)
+                Dim loView As Form = Application.OpenForms("frmTxtView")
+                Assert.Contains("AP217: U.220929", loView.Controls("txtView").Text)
+                loView.Close()
+                File.Delete(gERRFile)
+                DoubleClick(frm.lblMode)
+                Assert.Equal("沒找到檔案:" & gERRFile, frm.lblMsg.Text)
+            End Using
+            Start()
+            Using frm As New fmMain
+                Assert.True(frm.chkTM88.Checked)
+                Assert.Equal(mvType, frm.txtMatType.Text)
+            End Using
+        Finally
+            goFC.Execute("DELETE FROM shift WHERE shiftid = " & QuotStr(mvType))
+        End Try
     End Sub
 
 End Class
