@@ -33,11 +33,11 @@ ErrHandler:
     '
     Private Sub DispMatIO(ByVal psOPDate As String, ByVal psMatIONo As String)
         On Error GoTo ErrHandler
-        Dim liQty As Integer
-        Dim liIOQty As Integer
-        Dim liSInQty As Integer
-        Dim liSOutQty As Integer
-        Dim liScrapQty As Integer
+        Dim liQty As Decimal
+        Dim liIOQty As Decimal
+        Dim liSInQty As Decimal
+        Dim liSOutQty As Decimal
+        Dim liScrapQty As Decimal
         Dim lrs As FitsRS
         Dim lrs1 As FitsRS
         Dim psMatNo As String
@@ -66,10 +66,10 @@ ErrHandler:
             Do While Not lrs.EOF
                 psMatNo = lrs("MatNo") & ""
                 psItemName = lrs("MatName") & ""
-                liIOQty = CInt(ValFS(lrs("InQty")))
-                liSInQty = CInt(ValFS(lrs("SInQty")))
-                liSOutQty = CInt(ValFS(lrs("SOutQty")))
-                liScrapQty = CInt(ValFS(lrs("ScrapQty")))
+                liIOQty = ValFS(lrs("InQty"))
+                liSInQty = ValFS(lrs("SInQty"))
+                liSOutQty = ValFS(lrs("SOutQty"))
+                liScrapQty = ValFS(lrs("ScrapQty"))
                 '
                 If liIOQty <> 0 Then
                     liQty = liIOQty

@@ -192,6 +192,28 @@ Public Class AP217Tests
         f.cmdOK.PerformClick()
     End Sub
 
+    ''' <summary>The touch-screen receiving form, started on the test's day.</summary>
+    Private Function OpenN() As fmAP217N
+        Start()
+        gOPDate = DayText(0)
+        Dim frm As New fmAP217N
+        frm.Show()
+        Return frm
+    End Function
+
+    ''' <summary>Taps the shown button of a panel that reads psText.</summary>
+    Private Shared Sub Press(ByVal poPanel As Panel, ByVal psText As String)
+        poPanel.Controls.OfType(Of Button)().First(Function(b) b.Visible AndAlso b.Text = psText).PerformClick()
+    End Sub
+
+    Private Shared Function Shown(ByVal poPanel As Panel) As String()
+        Return poPanel.Controls.OfType(Of Button)().Where(Function(b) b.Visible).Select(Function(b) b.Text).ToArray()
+    End Function
+
+    Private Shared Function GridText(ByVal poGrid As C1FlexGridClassic, ByVal piRow As Integer, ByVal ParamArray piCols() As Integer) As String
+        Return String.Join("|", piCols.Select(Function(c) CStr(poGrid(piRow, c))))
+    End Function
+
     Private Shared Sub Key(ByVal f As AP217.frmNumKey, ByVal psValue As String)
         f.txtValue.Text = psValue
         f.cmdOK.PerformClick()
@@ -683,6 +705,66 @@ Public Class AP217Tests
         Finally
             goFC.Execute("DELETE FROM shift WHERE shiftid = " & QuotStr(mvType))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub TouchReceiving_ButtonsAndRowEdits_SaveABatch()
+        For i As Integer = 1 To 32
+            AddMat(i.ToString("00"), "N" & i, "kg", 2, If(i = 2, "*BOX=12", ""))
+        Next
+        Using frm As fmAP217N = OpenN(), dlg As New Dialogs()
+            Press(frm.pnlDispType, mvType)
+            Assert.Equal(30, Shown(frm.pnlDispItem).Length)
+            Assert.True(frm.cmdNextPage.Visible)
+            frm.cmdNextPage.PerformClick()
+            Assert.Equal({Mat("N31"), Mat("N32")}, Shown(frm.pnlDispItem))
+            Assert.False(frm.cmdNextPage.Visible)
+            frm.cmdPrevPage.PerformClick()
+            Assert.Equal(30, Shown(frm.pnlDispItem).Length)
+
+            Dim fg As C1FlexGridClassic = frm.fgTmp
+            Press(frm.pnlDispItem, Mat("N1"))
+            Press(frm.pnlDispItem, Mat("N2"))
+            Assert.Equal("02|" & Mat("N2") & "|入庫|1|BOX|BOX=12kg|24", GridText(fg, 2, 1, 2, 3, 4, 5, 6, 7))
+            frm.cmdQtyAdd.PerformClick()
+            frm.cmdQtyAdd.PerformClick()
+            frm.cmdQtyMinus.PerformClick()
+            Assert.Equal("2", CStr(fg(2, 4)))
+            frm.cmdIOType2.PerformClick()
+            Assert.Equal("轉入", CStr(fg(2, 3)))
+            fg.Row = 1
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "4.5"))
+            frm.cmdQty.PerformClick()
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "3"))
+            frm.cmdSetPrice.PerformClick()
+            dlg.Answer(Of AP217.frmANumKey)(Sub(f)
+                                                f.txtValue.Text = "破損"
+                                                f.cmdOK.PerformClick()
+                                            End Sub)
+            frm.cmdServType.PerformClick()
+            frm.cmdIOType4.PerformClick()
+            Assert.Equal("不良|4.5|kg|破損|3", GridText(fg, 1, 3, 4, 5, 6, 7))
+            Assert.Equal("總數量:6.5 ", frm.lblTotal.Text)
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, "P01"))
+            frm.cmdSuppID.PerformClick()
+            Assert.Equal("廠商1", frm.lblSuppID.Text)
+
+            frm.CmdOK.PerformClick()
+            Dim lsBatch As String = mvDay.ToString("yyMMdd") & "-001"
+            Assert.Equal(lsBatch, frm.txtMatIONo.Text)
+            Assert.Equal({lsBatch & "|01|0|0|0|4.5|破損|3|kg|廠商1|S01", lsBatch & "|02|0|2|0|0|BOX=12kg|24|BOX|廠商1|S01"},
+                         Rows("SELECT mationo, matno, inqty, sinqty, soutqty, scrapqty, remark, matprice, matunit, mattype, storeid FROM matio WHERE opdate = " &
+                              goFC.QuotDate(DayText(0)) & " ORDER BY rno").ToArray())
+            Assert.Equal("01|不良|4.5", GridText(fg, 1, 1, 3, 4))
+            Assert.Equal("02|轉入|2", GridText(fg, 2, 1, 3, 4))
+
+            frm.cmdClear.PerformClick()
+            Assert.Equal(1, fg.Rows)
+            Press(frm.pnlDispItem, Mat("N5"))
+            frm.CmdOK.PerformClick()
+            Assert.Equal(mvDay.ToString("yyMMdd") & "-002", frm.txtMatIONo.Text)
+            Assert.Equal("", frm.lblSuppID.Text)
+        End Using
     End Sub
 
 End Class
