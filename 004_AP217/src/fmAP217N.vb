@@ -9,10 +9,11 @@ Public Class fmAP217N
     Public Function ShowForm(ByVal psOPDate As String, ByVal psSuppID As String) As Boolean
         On Error GoTo ErrHandler
         ShowForm = False
-        ' The working date must be set before ShowDialog. The function returns True only after the
-        ' dialog closes.
+        ' The working date, and the supplier chosen on the main form, must be set before
+        ' ShowDialog. The function returns True only after the dialog closes.
         mvMatIO_OPDate = psOPDate
         Me.cmdOPDate.Text = _T("進貨日期", "") & ":" & vbNewLine & mvMatIO_OPDate
+        If psSuppID <> "" Then lblSuppID.Text = psSuppID
 
         '-----
         Me.ShowDialog()
@@ -1399,7 +1400,7 @@ ErrHandler:
         lo.fvProgID = "BK0217"
         vSQL = " SELECT  *  "
         vSQL &= " FROM MATIO "
-        vSQL &= " Where OPDate = " & goFC.QuotDate(bmBK3.gOPDate)
+        vSQL &= " Where OPDate = " & goFC.QuotDate(mvMatIO_OPDate)
         vSQL = vSQL & " And Mationo = " & QuotStr(txtMatIONo.Text, False)
         vSQL &= "  Order By RNo "
         lrs = FitsDB.goFC.Execute(vSQL)
@@ -1415,7 +1416,7 @@ ErrHandler:
             .CurrentY = .CurrentY + 100
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taLeftTop
             .FontSize = 8
-            .Paragraph = _T("  日期: ", "") & bmBK3.gOPDate
+            .Paragraph = _T("  日期: ", "") & mvMatIO_OPDate
             .CurrentY = .CurrentY + 200
             .LineSpacing = 120
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taJustMiddle
@@ -1442,7 +1443,7 @@ ErrHandler:
                     lbs = True
                 End If
                 If lsVal = "" Then
-                    .Paragraph = _T("  異動日期: ", "") & bmBK3.gOPDate
+                    .Paragraph = _T("  異動日期: ", "") & mvMatIO_OPDate
                     .CurrentY = .CurrentY + 200
                 End If
 

@@ -767,4 +767,61 @@ Public Class AP217Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TouchReceiving_QueryPrintChangeDateDeleteAndReport()
+        AddMat("01", "A", "kg", 10)
+        Dim lsBatch0 As String = mvDay.ToString("yyMMdd") & "-001", lsBatch1 As String = mvDay.AddDays(1).ToString("yyMMdd") & "-001"
+        AddIO(0, "01", "A", 3, lsBatch0, "廠商1")
+        AddIO(1, "01", "A", 5, lsBatch1, "廠商1")
+        SetSetting("AP7", "KP", "CPrinter", "PDF")
+        Using frm As fmAP217N = OpenN(), dlg As New Dialogs()
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, lsBatch0, 1))
+            frm.cmdQuery.PerformClick()
+            Assert.Equal(lsBatch0, frm.txtMatIONo.Text)
+            Assert.Equal("廠商1", frm.lblSuppID.Text)
+            Assert.Equal("01|入庫|3", GridText(frm.fgTmp, 1, 1, 3, 4))
+            dlg.Answer(Of AP217.frmVSPBlank)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrintSOut.PerformClick()
+            Assert.Equal({"出入庫明細表", "  日期: " & DayText(0), "品名|進貨|轉入|轉出|損耗", Mat("A") & "|3|0|0|0"}, Report().ToArray())
+
+            dlg.Answer(Of AP217.frmDate)(Sub(f) PickDay(f, mvDay.AddDays(1)))
+            frm.cmdOPDate.PerformClick()
+            Assert.Equal("進貨日期:" & vbNewLine & DayText(1), frm.cmdOPDate.Text)
+            Assert.Equal(1, frm.fgTmp.Rows)
+            dlg.Answer(Of AP217.frmCombo)(Sub(f)
+                                              Assert.Equal(2, f.fgCode.Rows)
+                                              Pick(f, lsBatch1, 1)
+                                          End Sub)
+            frm.cmdQuery.PerformClick()
+            dlg.Answer(Of AP217.frmVSPBlank)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrintSOut.PerformClick()
+            Assert.Equal({"出入庫明細表", "  日期: " & DayText(1), "品名|進貨|轉入|轉出|損耗", Mat("A") & "|5|0|0|0"}, Report().ToArray())
+
+            frm.fgTmp.Row = 1
+            dlg.Answer(Of AP217.frmSure)(Sub(f) f.cmdYes.PerformClick())
+            frm.cmdReturn.PerformClick()
+            Assert.Equal(1, frm.fgTmp.Rows)
+            Assert.Equal({lsBatch0}, Rows("SELECT mationo FROM matio WHERE matname = " & QuotStr(Mat("A"))).ToArray())
+
+            dlg.Answer(Of AP217.fmReport217)(Sub(f) f.cmdExit.PerformClick())
+            frm.cmdReport217.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Receiving_OpensTheTouchScreen_OnTheDayAndSupplierChosen()
+        Using frm As fmMain = OpenMain("S"), dlg As New Dialogs()
+            SetOption(frm.chkUseBKMatIO, False)
+            frm.txtSuppID.Text = "廠商1"
+            dlg.Answer(Of AP217.fmAP217N)(Sub(f)
+                                              Assert.Equal("進貨日期:" & vbNewLine & DayText(0), f.cmdOPDate.Text)
+                                              Assert.Equal("廠商1", f.lblSuppID.Text)
+                                              f.cmdExit.PerformClick()
+                                          End Sub)
+            frm.cmdExec.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+        End Using
+    End Sub
+
 End Class
