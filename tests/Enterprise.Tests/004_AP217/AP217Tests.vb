@@ -824,4 +824,45 @@ Public Class AP217Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Report217_SupplierSummaryAndReceivingDetail_WithTheDatePickers()
+        AddMat("01", "A", "kg", 10)
+        AddIO(0, "01", "A", 3, "b1", "廠商1")
+        AddIO(1, "02", "B", 2.5D, "b2", "廠商1")
+        AddIO(1, "03", "C", 7, "b3", "other")
+        AddIO(3, "01", "A", 1, "b4", "廠商1")
+        Start()
+        AP217.My.MyProject.Forms.frmPrint = Nothing
+        Using frm As New fmReport217, dlg As New Dialogs()
+            frm.Show()
+            Dim ld As Date = New Date(Today.Year, Today.Month, 1)
+            Assert.Equal({ld.ToString("yyyy/MM/dd"), ld.AddMonths(1).AddDays(-1).ToString("yyyy/MM/dd")}, {frm.txtDateB.Text, frm.txtDateE.Text})
+            frm.cmdLeft.PerformClick()
+            Assert.Equal({ld.AddMonths(-1).ToString("yyyy/MM/dd"), ld.AddDays(-1).ToString("yyyy/MM/dd")}, {frm.txtDateB.Text, frm.txtDateE.Text})
+            frm.cmdRight.PerformClick()
+            frm.cmdRight.PerformClick()
+            Assert.Equal({ld.AddMonths(1).ToString("yyyy/MM/dd"), ld.AddMonths(2).AddDays(-1).ToString("yyyy/MM/dd")}, {frm.txtDateB.Text, frm.txtDateE.Text})
+            dlg.Answer(Of AP217.frmDate)(Sub(f) PickDay(f, mvDay.AddDays(-1)))
+            DoubleClick(frm.txtDateB)
+            dlg.Answer(Of AP217.frmDate)(Sub(f) PickDay(f, mvDay.AddDays(2)))
+            DoubleClick(frm.txtDateE)
+            Assert.Equal({DayText(-1), DayText(2)}, {frm.txtDateB.Text, frm.txtDateE.Text})
+
+            dlg.Answer(Of AP217.frmPrint)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrintSupp.PerformClick()
+            Dim ls As List(Of String) = Report()
+            Assert.Equal({"店別: S01", "期間: " & DayText(-1) & " - " & DayText(2), "編號|廠商名稱|進貨金額"}, ls.Take(3).ToArray())
+            Assert.Contains("P01|廠商1|55", ls)
+
+            dlg.Answer(Of AP217.frmCombo)(Sub(f) Pick(f, "P01"))
+            DoubleClick(frm.txtSuppID2)
+            Assert.Equal("廠商1", frm.txtSuppID2.Text)
+            dlg.Answer(Of AP217.frmPrint)(Sub(f) f.cmdClose.PerformClick())
+            frm.cmdPrintMatIO.PerformClick()
+            Assert.Equal({"店別: S01", "廠商: 廠商1", "期間: " & DayText(-1) & " - " & DayText(2), "進貨日期|進貨單號|貨品編號|貨品名稱|單位|數量|進價|金 額|備註",
+                          DayText(0) & "|b1|01|" & Mat("A") & "|kg|3|10|30|", DayText(1) & "|b2|02|" & Mat("B") & "|kg|2.5|10|25|", "進貨合計: 55"}, Report().ToArray())
+            Assert.Equal(0, dlg.Pending)
+        End Using
+    End Sub
+
 End Class
