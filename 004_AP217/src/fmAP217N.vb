@@ -116,6 +116,8 @@ ErrHandler:
             Loop ' lrs.EOF
             '
             If fgTmp.Rows > 1 Then
+                ' The cursor goes to the first row of the batch, as the grid puts it there after a fill.
+                fgTmp.Row = 1
                 lsVal = fgTmp(fgTmp.Row, 3)
             Else
 
@@ -931,9 +933,10 @@ ErrHandler:
     '
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
         On Error Resume Next
-        ' Hide instead of Close keeps the instance, so ShowDialog in ShowForm returns and the form
-        ' keeps its state.
-        Me.Hide()
+        ' Closing a form shown with ShowDialog keeps the instance (it is not disposed), so ShowDialog
+        ' in ShowForm returns and the form keeps its state; Hide would leave the caller disabled
+        ' under Mono.
+        Me.Close()
     End Sub
 
 

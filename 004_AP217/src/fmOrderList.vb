@@ -126,7 +126,7 @@ ErrorHandler:
     End Sub
 
     Private Sub cmdExit_Click(sender As System.Object, e As System.EventArgs) Handles cmdCancel.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Public Sub New()
@@ -208,7 +208,9 @@ ErrorHandler:
 
         tmpMsg = _T("轉入配送資料完成")
         Call frmMsg.ShowMsg(tmpMsg)
-        Me.Hide()
+        ' The dialog ends through its result: the form is disabled here, and Mono ignores Close on
+        ' a disabled form.
+        Me.DialogResult = DialogResult.OK
 ErrorExit:
         On Error Resume Next
         Me.Enabled = True

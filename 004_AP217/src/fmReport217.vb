@@ -56,9 +56,9 @@ L1:
         lblMode.Text = ss
     End Sub
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
-        ' Hide keeps this instance alive, so the dates and supplier already entered are still
-        ' there when the form is shown again.
-        Hide()
+        ' Closing a form shown with ShowDialog keeps this instance alive, so the dates and supplier
+        ' already entered are still there when the form is shown again.
+        Close()
     End Sub
 
     Public Sub New()

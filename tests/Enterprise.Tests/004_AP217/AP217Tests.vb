@@ -630,6 +630,7 @@ Public Class AP217Tests
             frm.cmdFTPgetMO.PerformClick()
             Assert.Equal(0, dlg.Pending)
             Assert.Equal({"轉入配送資料完成"}, mvMsgs.ToArray())
+            Assert.True(frm.Enabled)
             Assert.Equal({mvDay.ToString("yyMMdd") & "-001|01|3|10|" & mvType, mvDay.ToString("yyMMdd") & "-001|02|3.5|5|" & mvType, lsBatch & "|01|2|10|" & mvType},
                          Rows("SELECT mationo, matno, inqty, matprice, mattype FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo, matno").ToArray())
             File.Delete(lsLocal)
@@ -752,6 +753,7 @@ Public Class AP217Tests
             frm.CmdOK.PerformClick()
             Dim lsBatch As String = mvDay.ToString("yyMMdd") & "-001"
             Assert.Equal(lsBatch, frm.txtMatIONo.Text)
+            Assert.Equal(Mat("N1") & ".", frm.lblMsg.Text)
             Assert.Equal({lsBatch & "|01|0|0|0|4.5|破損|3|kg|廠商1|S01", lsBatch & "|02|0|2|0|0|BOX=12kg|24|BOX|廠商1|S01"},
                          Rows("SELECT mationo, matno, inqty, sinqty, soutqty, scrapqty, remark, matprice, matunit, mattype, storeid FROM matio WHERE opdate = " &
                               goFC.QuotDate(DayText(0)) & " ORDER BY rno").ToArray())
@@ -797,7 +799,8 @@ Public Class AP217Tests
             frm.cmdPrintSOut.PerformClick()
             Assert.Equal({"出入庫明細表", "  日期: " & DayText(1), "品名|進貨|轉入|轉出|損耗", Mat("A") & "|5|0|0|0"}, Report().ToArray())
 
-            frm.fgTmp.Row = 1
+            Assert.Equal(lsBatch1, frm.txtMatIONo.Text)
+            Assert.Equal(1, frm.fgTmp.Row)
             dlg.Answer(Of AP217.frmSure)(Sub(f) f.cmdYes.PerformClick())
             frm.cmdReturn.PerformClick()
             Assert.Equal(1, frm.fgTmp.Rows)
@@ -821,6 +824,7 @@ Public Class AP217Tests
                                           End Sub)
             frm.cmdExec.PerformClick()
             Assert.Equal(0, dlg.Pending)
+            Assert.True(frm.Enabled)
         End Using
     End Sub
 
