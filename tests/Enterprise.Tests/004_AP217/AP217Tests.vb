@@ -52,7 +52,7 @@ Public Class AP217Tests
             End If
         Next
         goFC.Execute("DELETE FROM matlist WHERE mattype = " & QuotStr(mvType))
-        goFC.Execute("DELETE FROM xxcode WHERE dscp = " & QuotStr(mvType) & " OR code = " & QuotStr(mvType))
+        goFC.Execute("DELETE FROM xxcode WHERE dscp LIKE " & QuotStr(mvType & "%") & " OR code LIKE " & QuotStr(mvType & "%"))
         goFC.Execute("DELETE FROM matio WHERE matname LIKE " & QuotStr(mvType & "%"))
         goFC.Execute("DELETE FROM matorder WHERE matname LIKE " & QuotStr(mvType & "%"))
     End Sub
@@ -312,6 +312,14 @@ Public Class AP217Tests
             Assert.Equal({"storeid,orderdate,orderno,matname,qty,matno", "S01," & DayText(2) & ",N1," & Mat("A") & ",3,01", "S01," & DayText(2) & ",N1," & Mat("B") & ",6,02"},
                          File.ReadAllLines(Path.Combine(ftp.Folder, lsName)))
             Assert.False(File.Exists(Path.Combine(DatDir, lsName)))
+
+            ' A day without orders still sends the file, with its header alone.
+            frm.txtOrderDate.Text = DayText(3)
+            lsName = "DDMO" & mvDay.AddDays(3).ToString("yyyyMMdd") & "_S01.txt"
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdSendBHQ.PerformClick()
+            Assert.Equal("傳送訂貨檔完成:" & lsName, mvMsgs.Last())
+            Assert.Equal({"StoreID,OrderDate, OrderNo, MatName, Qty , MatNo "}, File.ReadAllLines(Path.Combine(ftp.Folder, lsName)))
         End Using
     End Sub
 
@@ -867,6 +875,28 @@ Public Class AP217Tests
                           DayText(0) & "|b1|01|" & Mat("A") & "|kg|3|10|30|", DayText(1) & "|b2|02|" & Mat("B") & "|kg|2.5|10|25|", "進貨合計: 55"}, Report().ToArray())
             Assert.Equal(0, dlg.Pending)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TouchReceiving_TypeButtonsPageOnWhenTheyAreMoreThanTheButtons()
+        For i As Integer = 1 To 40
+            goFC.Execute("INSERT INTO xxcode (codetype, code, dscp) VALUES ('MatType', " & QuotStr(mvType & i.ToString("00")) & ", " & QuotStr(mvType & "T" & i.ToString("00")) & ")")
+        Next
+        goFC.Execute("INSERT INTO matlist (mattype, matno, matname, matunit, matprice) VALUES (" & QuotStr(mvType & "T39") & ", '01', " & QuotStr(Mat("X")) & ", 'kg', 1)")
+        Try
+            Using frm As fmAP217N = OpenN()
+                Dim lsFirst As String() = Shown(frm.pnlDispType)
+                Assert.Equal(36, lsFirst.Length)
+                Assert.Equal("下一頁", lsFirst.Last())
+                Assert.DoesNotContain(mvType & "T39", lsFirst)
+                Press(frm.pnlDispType, "下一頁")
+                Assert.Contains(mvType & "T39", Shown(frm.pnlDispType))
+                Press(frm.pnlDispType, mvType & "T39")
+                Assert.Equal({Mat("X")}, Shown(frm.pnlDispItem))
+            End Using
+        Finally
+            goFC.Execute("DELETE FROM matlist WHERE mattype = " & QuotStr(mvType & "T39"))
+        End Try
     End Sub
 
 End Class
