@@ -68,7 +68,7 @@ Namespace bkLib
 
         ''' <summary>The value of psKey in section psSection of the settings file psFile; "" when missing.</summary>
         Public Function getIni(ByVal psFile As String, ByVal psSection As String, ByVal psKey As String) As String
-            If psFile = "" OrElse Not File.Exists(psFile) Then Return ""
+            If Not FileExists(psFile) Then Return ""
             Dim lbIn As Boolean = False
             For Each ls As String In File.ReadAllLines(psFile)
                 ls = ls.Trim()
@@ -516,7 +516,7 @@ Namespace bkLib
                     ls = Encoding.Default.GetString(lb)
                 End Try
                 ls = ls.TrimStart(ChrW(&HFEFF))
-                ls = Text.RegularExpressions.Regex.Replace(ls, "charset\s*=\s*[""']?[\w-]+", "charset=utf-8", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                ls = Text.RegularExpressions.Regex.Replace(ls, "(charset\s*=\s*[""']?)[\w-]+", "${1}utf-8", Text.RegularExpressions.RegexOptions.IgnoreCase)
                 File.WriteAllText(psDst, ls, New UTF8Encoding(False))
                 Return True
             Catch ex As Exception
@@ -535,12 +535,19 @@ Namespace bkLib
 
         ''' <summary>Starts a program with arguments.</summary>
         Public Sub StartProg(ByVal psExe As String, ByVal psArgs As String, ByVal piMode As Integer)
-            Process.Start(psExe, psArgs)
+            ' As FileExists: a path written with "\" names the program here with this system's separator.
+            Dim lsExe As String = psExe.Replace("\"c, Path.DirectorySeparatorChar)
+            Process.Start(If(File.Exists(lsExe), lsExe, psExe), psArgs)
         End Sub
 
         ''' <summary>Opens a file with the program the system gives its kind.</summary>
         Public Sub StartDoc(ByVal psFile As String, ByVal piShow As Integer)
-            Process.Start(New ProcessStartInfo(psFile) With {.UseShellExecute = True})
+            Try
+                Process.Start(New ProcessStartInfo(psFile) With {.UseShellExecute = True})
+            Catch ex As System.ComponentModel.Win32Exception
+                ' The system has no program for the file's kind: the text viewer shows it.
+                OpenTxtFile(psFile)
+            End Try
         End Sub
 #End Region
 

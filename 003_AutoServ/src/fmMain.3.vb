@@ -199,6 +199,10 @@ ErrHand:
 
 #End Region
 
+    Private Sub fmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        initForm()
+    End Sub
+
     Private Sub initForm()
         On Error GoTo ErrHand
         Dim loAddr As IPHostEntry
@@ -364,6 +368,7 @@ ErrHand:
         End If
 
         msCheckInvFix = getIni("CheckInvFix")
+        txtAQPwd.Text = getIni("AQPwd")
 
         cmdStop.Visible = False
         cmdExec.Visible = True
@@ -781,6 +786,7 @@ ErrHand:
 
         loReader = New System.IO.StreamReader(loStrm, System.Text.Encoding.UTF8)
         lsHtml = loReader.ReadToEnd
+        loResp.Close()
         lsHtml = System.Web.HttpUtility.UrlDecode(lsHtml, System.Text.Encoding.UTF8)
 
         Return lsHtml
