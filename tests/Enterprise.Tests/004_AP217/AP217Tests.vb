@@ -34,6 +34,9 @@ Public Class AP217Tests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = mvCurDir
+        For Each ls As String In Directory.GetFiles(DatDir, "*" & mvDay.ToString("yyyyMMdd") & "*")
+            File.Delete(ls)
+        Next
         Try
             Directory.Delete(mvDir, True)
         Catch ex As IOException
@@ -472,7 +475,6 @@ Public Class AP217Tests
             Assert.Contains(lsRows, Function(l) l.Contains("," & Mat("B") & ","))
             Assert.Equal(lsRows, File.ReadAllLines(Path.Combine(mvDir, "C:", "BK35_SD", lsDD), Text.Encoding.Default))
         End Using
-        File.Delete(Path.Combine(DatDir, lsDD))
     End Sub
 
     <Fact>
@@ -606,11 +608,9 @@ Public Class AP217Tests
     End Sub
 
     ''' <summary>Head office's delivery file MO&lt;date&gt;.txt of the test's day on the test's FTP server: store, date, name, quantity, shift.</summary>
-    Private Function MOFile(ByVal poFtp As TestHost, ByVal ParamArray psLines() As String) As String
-        Dim lsName As String = "MO" & mvDay.ToString("yyyyMMdd") & ".txt"
-        File.WriteAllLines(Path.Combine(poFtp.Folder, lsName), psLines, Text.Encoding.Default)
-        Return Path.Combine(DatDir, lsName)
-    End Function
+    Private Sub MOFile(ByVal poFtp As TestHost, ByVal ParamArray psLines() As String)
+        File.WriteAllLines(Path.Combine(poFtp.Folder, "MO" & mvDay.ToString("yyyyMMdd") & ".txt"), psLines, Text.Encoding.Default)
+    End Sub
 
     <Fact>
     Public Sub DeliveryFile_FetchedByFTP_QuantityFixed_ConfirmedIntoMATIO()
@@ -619,7 +619,7 @@ Public Class AP217Tests
         Dim lsBatch As String = mvDay.ToString("yyMMdd") & "-0900"
         AddIO(0, "01", "A", 2, lsBatch)
         Using ftp As TestHost = TestHost.Ftp(Path.Combine(mvDir, "ftp")), frm As fmMain = OpenMain("M", FtpIni(ftp)), dlg As New Dialogs()
-            Dim lsLocal As String = MOFile(ftp, """S01""," & DayText(0) & "," & Mat("A") & ",3,", "S02," & DayText(0) & "," & Mat("A") & ",8,",
+            MOFile(ftp, """S01""," & DayText(0) & "," & Mat("A") & ",3,", "S02," & DayText(0) & "," & Mat("A") & ",8,",
                                            "S01," & DayText(0) & "," & Mat("B") & ",4,")
             dlg.Answer(Of AP217.fmOrderList)(Sub(f) f.BeginInvoke(Sub()
                                                                       Assert.Equal(DayText(0), f.txtSendDate.Text)
@@ -641,7 +641,6 @@ Public Class AP217Tests
             Assert.True(frm.Enabled)
             Assert.Equal({mvDay.ToString("yyMMdd") & "-001|01|3|10|" & mvType, mvDay.ToString("yyMMdd") & "-001|02|3.5|5|" & mvType, lsBatch & "|01|2|10|" & mvType},
                          Rows("SELECT mationo, matno, inqty, matprice, mattype FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo, matno").ToArray())
-            File.Delete(lsLocal)
         End Using
     End Sub
 
@@ -650,7 +649,7 @@ Public Class AP217Tests
         AddMat("01", "A", "kg", 10)
         AddIO(0, "01", "A", 2, "B2")
         Using ftp As TestHost = TestHost.Ftp(Path.Combine(mvDir, "ftp")), frm As fmMain = OpenMain("Y", FtpIni(ftp)), dlg As New Dialogs()
-            Dim lsLocal As String = MOFile(ftp, "S02," & DayText(0) & "," & Mat("A") & ",3,SFTA1")
+            MOFile(ftp, "S02," & DayText(0) & "," & Mat("A") & ",3,SFTA1")
             frm.txtShiftID.Text = "A1"
             dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
             frm.cmdFTPgetMO.PerformClick()
@@ -665,7 +664,6 @@ Public Class AP217Tests
             frm.cmdFTPgetMO.PerformClick()
             Assert.Equal(0, dlg.Pending)
             Assert.Equal({"A1|3", "B2|2"}, Rows("SELECT mationo, inqty FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo").ToArray())
-            File.Delete(lsLocal)
         End Using
     End Sub
 
