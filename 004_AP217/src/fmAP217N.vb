@@ -9,10 +9,11 @@ Public Class fmAP217N
     Public Function ShowForm(ByVal psOPDate As String, ByVal psSuppID As String) As Boolean
         On Error GoTo ErrHandler
         ShowForm = False
-        ' The working date must be set before ShowDialog. The function returns True only after the
-        ' dialog closes.
+        ' The working date, and the supplier chosen on the main form, must be set before
+        ' ShowDialog. The function returns True only after the dialog closes.
         mvMatIO_OPDate = psOPDate
         Me.cmdOPDate.Text = _T("進貨日期", "") & ":" & vbNewLine & mvMatIO_OPDate
+        If psSuppID <> "" Then lblSuppID.Text = psSuppID
 
         '-----
         Me.ShowDialog()
@@ -33,11 +34,11 @@ ErrHandler:
     '
     Private Sub DispMatIO(ByVal psOPDate As String, ByVal psMatIONo As String)
         On Error GoTo ErrHandler
-        Dim liQty As Integer
-        Dim liIOQty As Integer
-        Dim liSInQty As Integer
-        Dim liSOutQty As Integer
-        Dim liScrapQty As Integer
+        Dim liQty As Decimal
+        Dim liIOQty As Decimal
+        Dim liSInQty As Decimal
+        Dim liSOutQty As Decimal
+        Dim liScrapQty As Decimal
         Dim lrs As FitsRS
         Dim lrs1 As FitsRS
         Dim psMatNo As String
@@ -66,10 +67,10 @@ ErrHandler:
             Do While Not lrs.EOF
                 psMatNo = lrs("MatNo") & ""
                 psItemName = lrs("MatName") & ""
-                liIOQty = CInt(ValFS(lrs("InQty")))
-                liSInQty = CInt(ValFS(lrs("SInQty")))
-                liSOutQty = CInt(ValFS(lrs("SOutQty")))
-                liScrapQty = CInt(ValFS(lrs("ScrapQty")))
+                liIOQty = ValFS(lrs("InQty"))
+                liSInQty = ValFS(lrs("SInQty"))
+                liSOutQty = ValFS(lrs("SOutQty"))
+                liScrapQty = ValFS(lrs("ScrapQty"))
                 '
                 If liIOQty <> 0 Then
                     liQty = liIOQty
@@ -115,6 +116,8 @@ ErrHandler:
             Loop ' lrs.EOF
             '
             If fgTmp.Rows > 1 Then
+                ' The cursor goes to the first row of the batch, as the grid puts it there after a fill.
+                fgTmp.Row = 1
                 lsVal = fgTmp(fgTmp.Row, 3)
             Else
 
@@ -930,9 +933,10 @@ ErrHandler:
     '
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
         On Error Resume Next
-        ' Hide instead of Close keeps the instance, so ShowDialog in ShowForm returns and the form
-        ' keeps its state.
-        Me.Hide()
+        ' Closing a form shown with ShowDialog keeps the instance (it is not disposed), so ShowDialog
+        ' in ShowForm returns and the form keeps its state; Hide would leave the caller disabled
+        ' under Mono.
+        Me.Close()
     End Sub
 
 
@@ -1399,7 +1403,7 @@ ErrHandler:
         lo.fvProgID = "BK0217"
         vSQL = " SELECT  *  "
         vSQL &= " FROM MATIO "
-        vSQL &= " Where OPDate = " & goFC.QuotDate(bmBK3.gOPDate)
+        vSQL &= " Where OPDate = " & goFC.QuotDate(mvMatIO_OPDate)
         vSQL = vSQL & " And Mationo = " & QuotStr(txtMatIONo.Text, False)
         vSQL &= "  Order By RNo "
         lrs = FitsDB.goFC.Execute(vSQL)
@@ -1415,7 +1419,7 @@ ErrHandler:
             .CurrentY = .CurrentY + 100
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taLeftTop
             .FontSize = 8
-            .Paragraph = _T("  日期: ", "") & bmBK3.gOPDate
+            .Paragraph = _T("  日期: ", "") & mvMatIO_OPDate
             .CurrentY = .CurrentY + 200
             .LineSpacing = 120
             .TextAlign = VSPrinter8Lib.TextAlignSettings.taJustMiddle
@@ -1442,7 +1446,7 @@ ErrHandler:
                     lbs = True
                 End If
                 If lsVal = "" Then
-                    .Paragraph = _T("  異動日期: ", "") & bmBK3.gOPDate
+                    .Paragraph = _T("  異動日期: ", "") & mvMatIO_OPDate
                     .CurrentY = .CurrentY + 200
                 End If
 
