@@ -428,7 +428,7 @@ Namespace bkLib
 
         ''' <summary>Empties the text boxes, combo boxes and check boxes inside poCtl.</summary>
         Public Sub ClearForm(ByVal poCtl As Control)
-            For Each lo As Control In poCtl.Controls
+            For Each lo As Control In InnerControls(poCtl)
                 If TypeOf lo Is TextBoxBase OrElse TypeOf lo Is ComboBox Then
                     lo.Text = ""
                 ElseIf TypeOf lo Is CheckBox Then
@@ -449,7 +449,7 @@ Namespace bkLib
         End Sub
 
         Private Sub SetLock(ByVal poCtl As Control, ByVal pbLock As Boolean)
-            For Each lo As Control In poCtl.Controls
+            For Each lo As Control In InnerControls(poCtl)
                 If TypeOf lo Is TextBoxBase Then
                     CType(lo, TextBoxBase).ReadOnly = pbLock OrElse Not lo.TabStop
                 ElseIf TypeOf lo Is ComboBox OrElse TypeOf lo Is CheckBox OrElse TypeOf lo Is DateTimePicker Then
@@ -687,6 +687,18 @@ Namespace bkLib
             End Try
         End Function
 #End Region
+
+        ''' <summary>The controls inside poCtl; for a docking tab also the pages it hides, which stay its pages.</summary>
+        Private Function InnerControls(ByVal poCtl As Control) As List(Of Control)
+            Dim ll As List(Of Control) = poCtl.Controls.Cast(Of Control)().ToList()
+            Dim lo As C1.Win.C1Command.C1DockingTab = TryCast(poCtl, C1.Win.C1Command.C1DockingTab)
+            If lo IsNot Nothing Then
+                For i As Integer = 0 To lo.TabPages.Count - 1
+                    If Not ll.Contains(lo.TabPages(i)) Then ll.Add(lo.TabPages(i))
+                Next
+            End If
+            Return ll
+        End Function
 
     End Module
 

@@ -64,6 +64,12 @@ Namespace C1.Win.C1Command
                     Return mvOwner.mvPages(index)
                 End Get
             End Property
+
+            Public ReadOnly Property Count As Integer
+                Get
+                    Return mvOwner.mvPages.Count
+                End Get
+            End Property
         End Class
 
         ''' <summary>Index of the shown page among all pages; -1 when none.</summary>

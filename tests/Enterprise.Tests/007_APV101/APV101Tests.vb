@@ -222,8 +222,11 @@ Public Class APV101Tests
 
     <Fact>
     Public Sub AddNew_SavesTheCustomer_BlankNumberRefused()
+        NewCust("0", "前一位", "", "", "A100")
         OpenForm()
+        Query()
         mvForm.cmdAddnew.PerformClick()
+        Assert.Equal("", mvForm.txtIDNo.Text)
         Using dlg As New Dialogs()
             dlg.Answer(Of frmMsg)(Sub(f) f.cmdOK.PerformClick())
             mvForm.cmdExec.PerformClick()
@@ -237,14 +240,15 @@ Public Class APV101Tests
         mvForm.txtTEL1.Text = "02-2222333"
         mvForm.cmdExec.PerformClick()
 
-        Dim rs As FitsRS = goFC.Execute("SELECT RNo, CustName, BirthDate, Tel1 FROM Cust WHERE CustNo = " & QuotStr(mvTag & "1"))
+        Dim rs As FitsRS = goFC.Execute("SELECT RNo, CustName, BirthDate, Tel1, IDNo FROM Cust WHERE CustNo = " & QuotStr(mvTag & "1"))
         Assert.False(rs.EOF)
         Assert.Equal("新客戶", rs("CustName"))
         Assert.Equal("1990/01/02", rs("BirthDate"))
+        Assert.Equal("", rs("IDNo"))
         Assert.Equal(rs("RNo"), mvForm.txtRNo.Text)
-        Assert.Equal(2, mvForm.fgList.Rows)
-        Assert.Equal(mvTag & "1", mvForm.fgList(1, 1))
-        Assert.Equal("02-2222333", mvForm.fgList(1, 7))
+        Assert.Equal(3, mvForm.fgList.Rows)
+        Assert.Equal(mvTag & "1", mvForm.fgList(2, 1))
+        Assert.Equal("02-2222333", mvForm.fgList(2, 7))
         Assert.True(mvForm.cmdUpdate.Enabled)
     End Sub
 
