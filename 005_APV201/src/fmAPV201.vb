@@ -1218,7 +1218,7 @@ errHandle:
             objAdd.VIPName = vCustName
             objAdd.VIPNo = vCustNo
             If objAdd.AddNew(goFC) = False Then
-                vMsg = _T("設定點數新增錯誤:") + vCustNo + _T(" 點數:") + CStr(iSumPoint)
+                vMsg = _T("設定點數新增錯誤:") + vCustNo + _T(" 點數:") + CStr(vPoint1)
                 WriteLog(vMsg)
             Else
                 vSQL = "Update Cust set TPoint = " & CStr(vPoint1)
