@@ -887,7 +887,11 @@ Public Class AP217Tests
                 Assert.Equal(36, lsFirst.Length)
                 Assert.Equal("下一頁", lsFirst.Last())
                 Assert.DoesNotContain(mvType & "T39", lsFirst)
-                Press(frm.pnlDispType, "下一頁")
+                ' Other tests' material types may stand before this test's: page on until its own shows.
+                For i As Integer = 1 To 20
+                    Press(frm.pnlDispType, "下一頁")
+                    If Shown(frm.pnlDispType).Contains(mvType & "T39") Then Exit For
+                Next
                 Assert.Contains(mvType & "T39", Shown(frm.pnlDispType))
                 Press(frm.pnlDispType, mvType & "T39")
                 Assert.Equal({Mat("X")}, Shown(frm.pnlDispItem))
