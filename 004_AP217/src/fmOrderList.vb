@@ -126,7 +126,7 @@ ErrorHandler:
     End Sub
 
     Private Sub cmdExit_Click(sender As System.Object, e As System.EventArgs) Handles cmdCancel.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Public Sub New()
@@ -158,12 +158,12 @@ ErrorHandler:
         End If
 
         ' The delete runs before any insert, so confirming again replaces that day's receipts
-        ' instead of adding duplicates. In shift mode "Y" only the current shift's records are
-        ' removed. Otherwise the whole day is removed.
+        ' instead of adding duplicates. In modes "Y", "M" and "S" only the records of the key
+        ' written below (shift or batch) are removed. Otherwise the whole day is removed.
         vSQL = "Delete from matio "
         vSQL = vSQL & " Where OPDate = " & goFC.QuotDate(tmpOPDate)
-        If mvShiftMatRpt = "Y" Then
-            vSQL = vSQL & " And mationo = " & QuotStr(mvShiftID)
+        If mvShiftMatRpt = "Y" Or mvShiftMatRpt = "M" Or mvShiftMatRpt = "S" Then
+            vSQL = vSQL & " And mationo = " & QuotStr(tmpMatIONo)
         End If
         Call goFC.Execute(vSQL)
 
@@ -208,7 +208,9 @@ ErrorHandler:
 
         tmpMsg = _T("轉入配送資料完成")
         Call frmMsg.ShowMsg(tmpMsg)
-        Me.Hide()
+        ' The dialog ends through its result: the form is disabled here, and Mono ignores Close on
+        ' a disabled form.
+        Me.DialogResult = DialogResult.OK
 ErrorExit:
         On Error Resume Next
         Me.Enabled = True
