@@ -222,7 +222,10 @@ Public Class AutoServTests
         Assert.Contains(",S" & lsNo1 & ",", File.ReadAllText(Path.Combine(AP303.App.Path, "RT_TXN.txt")))
 
         mvCloud = CloudHost.CloudServer.Start(mvCloudPort, mvFtp.Folder)
-        Threading.Thread.Sleep(2100)
+        Dim ldLast As Date = Date.ParseExact(Ini("LastRTBackup"), "yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        Do While Not goFC.ExecParams("SELECT 1 WHERE localtimestamp(0) - interval '1 second' <= @p0", ldLast).EOF
+            Threading.Thread.Sleep(100)     ' till a check stamped now falls after the last backup
+        Loop
         Dim lsNo2 As String = AddOpenCheck()
         mvForm.DoTimerWork()
         Dim lsCloud As String = File.ReadAllText(StoreFile("RT_TXN2.txt"))
