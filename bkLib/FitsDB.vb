@@ -37,11 +37,11 @@ Namespace fpsGlobal
                 lb.Append("{")
                 For i As Integer = 0 To poRS.FieldCount - 1
                     If i > 0 Then lb.Append(",")
-                    lb.Append(JSONStr(poRS.FieldName(i))).Append(":")
+                    lb.Append(bmBase.QuotDStr(poRS.FieldName(i))).Append(":")
                     If poRS.DataType(i) = AP303.FitsDataType.Numeric AndAlso poRS(i) <> "" Then
                         lb.Append(poRS(i))
                     Else
-                        lb.Append(JSONStr(poRS(i)))
+                        lb.Append(bmBase.QuotDStr(poRS(i)))
                     End If
                 Next
                 lb.Append("}")
@@ -50,21 +50,6 @@ Namespace fpsGlobal
             lb.Append("]")
             File.WriteAllText(psFile, lb.ToString(), New UTF8Encoding(False))
         End Sub
-
-        Private Function JSONStr(ByVal ps As String) As String
-            Dim lb As New StringBuilder("""")
-            For Each c As Char In ps
-                Select Case c
-                    Case """"c, "\"c : lb.Append("\").Append(c)
-                    Case vbCr(0) : lb.Append("\r")
-                    Case vbLf(0) : lb.Append("\n")
-                    Case vbTab(0) : lb.Append("\t")
-                    Case Else
-                        If AscW(c) < 32 Then lb.Append("\u" & AscW(c).ToString("x4")) Else lb.Append(c)
-                End Select
-            Next
-            Return lb.Append("""").ToString()
-        End Function
 
         ''' <summary>
         ''' Writes one table section of a transaction file: psTag (TABLECSV_name), a header of the

@@ -38,8 +38,8 @@ Namespace bkLib
         ''' Runs psSQL and puts its records below the header row (the rows there before go), one row
         ''' a record, the fields in select order as text (NULL is "").
         ''' </summary>
-        Public Sub FGLoad(ByVal poGrid As C1FlexGridClassic, ByVal psSQL As String)
-            Dim lrs As FitsRS = FitsDB.goFC.Execute(psSQL)
+        Public Sub FGLoad(ByVal poGrid As C1FlexGridClassic, ByVal psSQL As String, ByVal ParamArray pvValues() As Object)
+            Dim lrs As FitsRS = If(pvValues.Length = 0, FitsDB.goFC.Execute(psSQL), FitsDB.goFC.ExecParams(psSQL, pvValues))
             poGrid.Rows = Math.Max(poGrid.FixedRows, 1)
             If poGrid.Cols < lrs.FieldCount Then poGrid.Cols = lrs.FieldCount
             Do Until lrs.EOF

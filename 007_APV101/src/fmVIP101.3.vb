@@ -966,9 +966,9 @@ LocalError:
         ' grid back to its header for each customer, so rows added or deleted here stay until saved.
         If TabPage.SelectedIndex = 4 And fgVIPPoint.Rows = 1 And (mvFormMode = "BROWSEMODE" Or mvFormMode = "UPDATEMODE") Then
             vSQL = "Select RNo, VIPNo, VIPName, ItemType, TransDate, Point, Remark From VIPPointI "
-            vSQL &= " Where VIPNo = " & QuotStr(textCustNo.Text, False)
+            vSQL &= " Where VIPNo = @p0 "
             vSQL &= " Order By TransDate, RNo "
-            FGLoad(fgVIPPoint, vSQL)
+            FGLoad(fgVIPPoint, vSQL, textCustNo.Text)
             fgVIPPoint.AutoSize(0, fgVIPPoint.Cols - 1)
             DispCalcVipPoint()
         End If

@@ -73,29 +73,6 @@ Public Class AP215Tests
         End Using
     End Sub
 
-    Private Shared Function Query(ByVal psSQL As String, ParamArray pvValues() As Object) As List(Of String())
-        Dim lv As New List(Of String())
-        Using lc As New NpgsqlConnection(TestDb.CntStr)
-            lc.Open()
-            Using lo As NpgsqlCommand = lc.CreateCommand()
-                lo.CommandText = psSQL
-                For i As Integer = 0 To pvValues.Length - 1
-                    lo.Parameters.AddWithValue("p" & i, pvValues(i))
-                Next
-                Using lr = lo.ExecuteReader()
-                    Do While lr.Read()
-                        Dim ls(lr.FieldCount - 1) As String
-                        For c As Integer = 0 To lr.FieldCount - 1
-                            ls(c) = If(lr.IsDBNull(c), "", Convert.ToString(lr.GetValue(c), CultureInfo.InvariantCulture))
-                        Next
-                        lv.Add(ls)
-                    Loop
-                End Using
-            End Using
-        End Using
-        Return lv
-    End Function
-
     Private Sub AddIO(ByVal psMat As String, ByVal pd As Date, ByVal pnIn As Decimal, Optional ByVal pnSIn As Decimal = 0,
                       Optional ByVal pnSOut As Decimal = 0, Optional ByVal pnScrap As Decimal = 0)
         Dim lo As New MATIO With {.OPDate = pd, .MatIONo = "1", .MatName = psMat, .InQty = pnIn, .SInQty = pnSIn,

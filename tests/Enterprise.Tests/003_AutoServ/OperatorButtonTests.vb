@@ -152,6 +152,21 @@ Public Class OperatorButtonTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Clicks the button, the dialogs before its closing message answered by poAnswer; gives that message.</summary>
+    Private Function PressForMsg(ByVal poButton As Button, ByVal poAnswer As Action(Of Dialogs), Optional ByVal piWait As Integer = 10) As String
+        Dim lsMsg As String = ""
+        Using dlg As New Dialogs(piWait)
+            If poAnswer IsNot Nothing Then poAnswer(dlg)
+            dlg.Answer(Of frmMsg)(Sub(f)
+                                      lsMsg = f.lblText.Text
+                                      f.cmdOK.PerformClick()
+                                  End Sub)
+            Press(poButton)
+            Assert.Equal(0, dlg.Pending)
+        End Using
+        Return lsMsg
+    End Function
+
     Private Shared Function PickDay(ByVal pd As Date) As Action(Of frmDate)
         Return Sub(f)
                    f.calDate.SetDate(pd)
@@ -203,16 +218,7 @@ Public Class OperatorButtonTests
         msOldInvDir = GetSetting("BK3", "IP", "InvE_Dir", "")
         SaveSetting("BK3", "IP", "InvE_Dir", Path.Combine(msDir, "inv"))
         Start()
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs()
-            dlg.Answer(Of frmDate)(PickDay(ld))
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdResendDDfiles)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdResendDDfiles, Sub(d) d.Answer(Of frmDate)(PickDay(ld)))
         Assert.Equal("重傳DD檔作業完成2231/05/06", lsMsg)
         Assert.Equal("menu", File.ReadAllText(StoreFile("DDMenu_Bak.TXT")))
         Assert.Equal("day", File.ReadAllText(StoreFile("DD22310506_Bak.TXT")))
@@ -260,16 +266,7 @@ Public Class OperatorButtonTests
         msOldInvDir = GetSetting("BK3", "IP", "InvE_Dir", "")
         SaveSetting("BK3", "IP", "InvE_Dir", Path.Combine(msDir, "inv"))
         Start()
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs()
-            dlg.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick())
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdRestoreInvE)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdRestoreInvE, Sub(d) d.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick()))
         Assert.Equal("cloud invLast.txt", File.ReadAllText(Path.Combine(msDir, "inv", "invLast.txt")))
         Assert.Equal("cloud invNOBE.txt", File.ReadAllText(Path.Combine(msDir, "inv", "invNOBE.txt")))
         ' The host has no invNOBENext.txt: the local one stays and the message says so.
@@ -300,16 +297,7 @@ Public Class OperatorButtonTests
         AppFile("RT_TXN2.txt")
         Start()
         For i As Integer = 1 To 2
-            Dim lsMsg As String = ""
-            Using dlg As New Dialogs()
-                dlg.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick())
-                dlg.Answer(Of frmMsg)(Sub(f)
-                                          lsMsg = f.lblText.Text
-                                          f.cmdOK.PerformClick()
-                                      End Sub)
-                Press(mvForm.cmdRestoreRT_TXN)
-                Assert.Equal(0, dlg.Pending)
-            End Using
+            Dim lsMsg As String = PressForMsg(mvForm.cmdRestoreRT_TXN, Sub(d) d.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick()))
             Assert.StartsWith("雲端交易資料已還原:4筆", lsMsg)
         Next
         Assert.Equal("4", Sql("SELECT count(*) FROM ocheck WHERE checkno LIKE @p0 AND opdate = '2231-05-06'", "S" & msTag & "%"))
@@ -358,15 +346,7 @@ Public Class OperatorButtonTests
         AddIni("SMTPHost=127.0.0.1", "SMTPPort=" & moSmtp.Port)
         Start()
         mvForm.txtEMail.Text = "boss" & msTag & "@localhost"
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs()
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdTestMail)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdTestMail, Nothing)
         Assert.Equal("測試發信OK:boss" & msTag & "@localhost", lsMsg)
         Assert.Contains("boss" & msTag & "@localhost", Assert.Single(moSmtp.Mails()))
     End Sub
@@ -464,15 +444,7 @@ Public Class OperatorButtonTests
         Dim lsLocal As String = Path.Combine(App.Path, "RT_TXN.txt")
         If File.Exists(lsLocal) Then File.Delete(lsLocal)
         Start()
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs()
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdCheckRT_TXN)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdCheckRT_TXN, Nothing)
         Assert.Equal("雲端備份檔有2筆帳單", lsMsg)
     End Sub
 
@@ -536,16 +508,7 @@ Public Class OperatorButtonTests
     <Fact>
     Public Sub RestoreDDfiles_ADayTheHostHasNoBackupOf_LeavesTheFolderAlone()
         Start()
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs()
-            dlg.Answer(Of frmDate)(PickDay(New Date(2231, 5, 7)))
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdRestoreDDfiles)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdRestoreDDfiles, Sub(d) d.Answer(Of frmDate)(PickDay(New Date(2231, 5, 7))))
         Assert.StartsWith("DD22310507_Bak.TXT下載失敗.", lsMsg)
         Assert.Empty(Directory.GetFiles(Path.Combine(msDir, "bak")))
     End Sub
@@ -555,16 +518,7 @@ Public Class OperatorButtonTests
         WriteCloudTxn("2231/05/06", "TABLECSV_INVOICE", "StoreID,NoSuchColumn,InvNo", msTag & ",x,AB" & msTag)
         AppFile("RT_TXN2.txt")
         Start()
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs()
-            dlg.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick())
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdRestoreRT_TXN)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdRestoreRT_TXN, Sub(d) d.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick()))
         Assert.Equal("雲端交易資料載入錯誤, 已還原:4筆", lsMsg)
         Assert.Equal("0", Sql("SELECT count(*) FROM invoice WHERE invno = @p0", "AB" & msTag))
         Assert.Equal("2", Sql("SELECT count(*) FROM ocheck WHERE checkno LIKE @p0", "S" & msTag & "%"))
@@ -574,15 +528,7 @@ Public Class OperatorButtonTests
     Public Sub CustCHK_ARegistrationOfAnotherStore_IsErased()
         AddIni("CUST_REG=REG0900000001")
         Start()
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs()
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdCust_CHK)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdCust_CHK, Nothing)
         Assert.Equal("AP7CID檢查錯誤,請重新登錄", lsMsg)
         Assert.Equal("", bmBase.getIni("CUST_REG"))
     End Sub
@@ -617,15 +563,7 @@ Public Class OperatorButtonTests
         AddIni("SMTPHost=127.0.0.1", "SMTPPort=" & FreePort())
         Start()
         mvForm.txtEMail.Text = "boss" & msTag & "@localhost"
-        Dim lsMsg As String = ""
-        Using dlg As New Dialogs(40)
-            dlg.Answer(Of frmMsg)(Sub(f)
-                                      lsMsg = f.lblText.Text
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
-            Press(mvForm.cmdTestMail)
-            Assert.Equal(0, dlg.Pending)
-        End Using
+        Dim lsMsg As String = PressForMsg(mvForm.cmdTestMail, Nothing, 40)
         Assert.Equal("測試發信失敗:boss" & msTag & "@localhost", lsMsg)
     End Sub
 #End Region

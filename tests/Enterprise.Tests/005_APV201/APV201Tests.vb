@@ -57,29 +57,6 @@ Public Class APV201Tests
         Return msTag & psName
     End Function
 
-    Private Shared Function Query(ByVal psSQL As String, ParamArray pvValues() As Object) As List(Of String())
-        Dim lv As New List(Of String())
-        Using lc As New NpgsqlConnection(TestDb.CntStr)
-            lc.Open()
-            Using lo As NpgsqlCommand = lc.CreateCommand()
-                lo.CommandText = psSQL
-                For i As Integer = 0 To pvValues.Length - 1
-                    lo.Parameters.AddWithValue("p" & i, pvValues(i))
-                Next
-                Using lr = lo.ExecuteReader()
-                    Do While lr.Read()
-                        Dim ls(lr.FieldCount - 1) As String
-                        For c As Integer = 0 To lr.FieldCount - 1
-                            ls(c) = If(lr.IsDBNull(c), "", Convert.ToString(lr.GetValue(c), CultureInfo.InvariantCulture))
-                        Next
-                        lv.Add(ls)
-                    Loop
-                End Using
-            End Using
-        End Using
-        Return lv
-    End Function
-
     Private Sub AddCust(ByVal psName As String, ByVal psCustName As String, ByVal pdBirth As Date, ByVal psMobile As String,
                         ByVal piPoint As Integer, Optional ByVal psRemark As String = "", Optional ByVal psMark As String = "")
         Query("INSERT INTO cust (custno, custname, birthdate, tel1, mobile, discrate, tpoint, firstdate, goodthru, remark, custmark) " &
