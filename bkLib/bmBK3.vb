@@ -63,8 +63,8 @@ Namespace bkLib
         End Function
 
         ''' <summary>
-        ''' After a restore from the cloud: removes the second and later copies of each check, order,
-        ''' order line and invoice of business day psDate (same number; the oldest row stays).
+        ''' After a restore from the cloud: removes the earlier copies of each check, order, order line
+        ''' and invoice of business day psDate (same number; the newest row, the one sent last, stays).
         ''' </summary>
         Public Sub FixRestoreDup(ByVal psDate As String)
             Dim ld As Date = CVDate(psDate).Date
@@ -72,7 +72,7 @@ Namespace bkLib
             For Each ls As String In {"ocheck checkno", "orderh orderpid", "orderi orderpid listno", "invoice invno"}
                 Dim lsPart As String() = ls.Split(" "c)
                 Dim lsSQL As String = "DELETE FROM " & lsPart(0) & " a USING " & lsPart(0) & " b" &
-                                      " WHERE a.opdate = @p0 AND b.opdate = a.opdate AND a.rno > b.rno"
+                                      " WHERE a.opdate = @p0 AND b.opdate = a.opdate AND a.rno < b.rno"
                 For i As Integer = 1 To lsPart.Length - 1
                     lsSQL &= " AND a." & lsPart(i) & " = b." & lsPart(i)
                 Next

@@ -673,7 +673,11 @@ Namespace bkLib
                     Dim liPort As Integer = CInt(ValFS(getIni("SMTPPort")))
                     Using loSmtp As New Net.Mail.SmtpClient(getIni("SMTPHost"), If(liPort > 0, liPort, 25)) With {.Timeout = 30000}
                         If getIni("SMTPUser") <> "" Then loSmtp.Credentials = New Net.NetworkCredential(getIni("SMTPUser"), getIni("SMTPPwd"))
-                        loSmtp.Send(loMail)
+                        Try
+                            loSmtp.Send(loMail)
+                        Finally
+                            loMail.Attachments.Dispose()      ' frees the attached file, sent or not
+                        End Try
                     End Using
                 End Using
                 Return True

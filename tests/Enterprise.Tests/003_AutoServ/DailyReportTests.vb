@@ -273,7 +273,7 @@ Public Class DailyReportTests
     End Sub
 
 
-    ''' <summary>The day's sales mail: to both manager parameters, the last days' totals in its text, DE.html attached, logged.</summary>
+    ''' <summary>The day's sales mail: to both manager parameters, the last days' totals in its text, DE.html attached, logged; the file is free again after a mail sent and one that failed.</summary>
     <Fact>
     Public Sub DailyMailGoesToTheManagers()
         AddMCheck(mdDay, 5, 3200)
@@ -291,6 +291,8 @@ Public Class DailyReportTests
             Assert.Contains("<p>" & msTag & "</p>", lsMail)
         End Using
         Assert.Single(Exec("SELECT 1 FROM xxaplog WHERE apid = '葆光雲服務' AND apmsg = @p0", msDay))
+        Run("SendDailyReport", msDay)     ' the test's mail server has stopped
+        File.WriteAllText(Path.Combine(App.Path, "DE.html"), "next closing")
     End Sub
 
     ''' <summary>The customer app with the two workbooks mails each of them, the second after the first.</summary>

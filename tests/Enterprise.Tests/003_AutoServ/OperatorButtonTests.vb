@@ -299,6 +299,7 @@ Public Class OperatorButtonTests
         For i As Integer = 1 To 2
             Dim lsMsg As String = PressForMsg(mvForm.cmdRestoreRT_TXN, Sub(d) d.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick()))
             Assert.StartsWith("雲端交易資料已還原:4筆", lsMsg)
+            File.WriteAllText(StoreFile("RT_TXN2.txt"), File.ReadAllText(StoreFile("RT_TXN2.txt")).Replace(",350,2,", ",300,2,"))     ' check 1 sent again after a discount
         Next
         Assert.Equal("4", Sql("SELECT count(*) FROM ocheck WHERE checkno LIKE @p0 AND opdate = '2231-05-06'", "S" & msTag & "%"))
         Assert.Equal("350.00", Sql("SELECT checkamt FROM ocheck WHERE checkno = @p0 ORDER BY rno LIMIT 1", "S" & msTag & "1"))
@@ -311,6 +312,7 @@ Public Class OperatorButtonTests
             Assert.Equal(0, dlg.Pending)
         End Using
         Assert.Equal("2", Sql("SELECT count(*) FROM ocheck WHERE checkno LIKE @p0", "S" & msTag & "%"))
+        Assert.Equal("300.00", Sql("SELECT checkamt FROM ocheck WHERE checkno = @p0", "S" & msTag & "1"))
         Assert.Equal("1", Sql("SELECT count(*) FROM orderi WHERE refcheckno = @p0", "S" & msTag & "1"))
     End Sub
 
@@ -487,20 +489,30 @@ Public Class OperatorButtonTests
         Sql("INSERT INTO menuitem (typeno, itemno, itemname) VALUES (1, 1, @p0)", msTag)
         Directory.CreateDirectory(Path.Combine(msFtpDir, "Upload"))
         Directory.CreateDirectory(Path.Combine(msFtpDir, "ItemJPG"))
-        File.WriteAllBytes(Path.Combine(msFtpDir, "Upload", "MenuExt.mdb"), {})
-        File.WriteAllText(Path.Combine(msFtpDir, "ItemJPG", "101.jpg"), "jpg")
+        WriteMenuExt(Path.Combine(msFtpDir, "Upload", "MenuExt.mdb"), "(1, 'Tea', '" & msTag & "JP')")
+        File.WriteAllText(Path.Combine(msFtpDir, "ItemJPG", "1.jpg"), "jpg")
         Dim lsImg As String = Path.Combine(msDir, "C:", "APItemImg")
         Directory.CreateDirectory(Path.Combine(lsImg, "ItemJPG"))
         Directory.CreateDirectory(Path.Combine(lsImg, "Upload"))
-        File.WriteAllLines(Path.Combine(lsImg, "APItemImg.ini"), {"[PARAM]", "HttpImgDir=img", "BIG5JP=N", "ENG_JP=N"})
+        File.WriteAllLines(Path.Combine(lsImg, "APItemImg.ini"), {"[PARAM]", "HttpImgDir=http://menu/img", "BIG5JP=N", "ENG_JP=Y"})
         AddIni("MPOHost=127.0.0.1", "MPOAcct=ap7")
         AppFile("MenuExt.mdb")
         Start()
         Press(mvForm.cmdExec)
         mvForm.Timer1.Enabled = False
-        Assert.Equal("jpg", File.ReadAllText(Path.Combine(lsImg, "ItemJPG", "101.jpg")))
+        Assert.Equal("jpg", File.ReadAllText(Path.Combine(lsImg, "ItemJPG", "1.jpg")))
         Assert.True(File.Exists(Path.Combine(lsImg, "MenuExt.mdb")))
-        Assert.Contains("""" & msTag & """", File.ReadAllText(Path.Combine(lsImg, "Upload", "MenuItem.json")))
+        Assert.Contains("{""typeno"":1,""itemno"":1,""itemname"":""" & msTag & """,""engname"":""" & msTag & "JP"",""img"":""http://menu/img/1.jpg""}",
+                        File.ReadAllText(Path.Combine(lsImg, "Upload", "MenuItem.json")))
+    End Sub
+
+    ''' <summary>A menu extension database (an SQLite file here, as every Access file) with the rows psValues: "(ItemNo, 'EngName', 'JPName'), ...".</summary>
+    Friend Shared Sub WriteMenuExt(ByVal psFile As String, ByVal psValues As String)
+        File.WriteAllBytes(psFile, {})
+        Dim lc As New FitsConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & psFile)
+        lc.Execute("CREATE TABLE MenuExt (ItemNo INTEGER, EngName TEXT, JPName TEXT)")
+        If psValues <> "" Then lc.Execute("INSERT INTO MenuExt VALUES " & psValues)
+        lc.Close()
     End Sub
 #End Region
 

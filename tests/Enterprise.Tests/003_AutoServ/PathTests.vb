@@ -142,7 +142,7 @@ Public Class PathTests
         End Using
         Directory.CreateDirectory(Path.Combine(msFtpDir, "Upload"))
         Directory.CreateDirectory(Path.Combine(msFtpDir, "ItemJPG"))
-        File.WriteAllBytes(Path.Combine(msFtpDir, "Upload", "MenuExt.mdb"), {})
+        OperatorButtonTests.WriteMenuExt(Path.Combine(msFtpDir, "Upload", "MenuExt.mdb"), "")
         File.WriteAllText(Path.Combine(msFtpDir, "ItemJPG", "101.jpg"), "jpg")
         CFile("APItemImg/APItemImg.ini", "[PARAM]" & vbCrLf & "BIG5JP=N")
         AppFile("MenuExt.mdb")
