@@ -51,6 +51,14 @@ Partial Public Class fmAP215
         Else
             chkPrintMatNo.Checked = False
         End If
+        ' A missing ShiftMatRpt parameter means mode "N". In shift mode ("Y") fgShift holds the
+        ' shifts in the columns ShiftUsageCheck reads: 0 the code it finds, 2 the code, 3 the name.
+        If Not GetParamValue("ShiftMatRpt", mvShiftMatRpt, Nothing) Then
+            mvShiftMatRpt = "N"
+        Else
+            mvShiftMatRpt = UCase(mvShiftMatRpt)
+        End If
+        If mvShiftMatRpt = "Y" Then FGLoad(fgShift, "Select shiftid, shiftname, shiftid, shiftname From shift Order By shiftid")
         Me.TabPage.SelectedIndex = 0
         ' Only the tab at index 3 is shown besides the selected first tab. Tabs 1 and 2 stay
         ' hidden.

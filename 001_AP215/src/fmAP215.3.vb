@@ -214,7 +214,7 @@ Partial Public Class fmAP215
             End If
 
             ' Cell order must match the FGCOL constants: column 10 is the posted-out quantity, 11
-            ' the adjustment, 13 the opening date. Columns 9 and 10 start empty.
+            ' the adjustment, 14 the opening date. Columns 9 and 10 start empty.
             vMatRowDoc = ""
             vMatRowDoc = vMatRowDoc & vMatNo & vbTab     '物料代碼
             vMatRowDoc = vMatRowDoc & rsTmp("MatName") & vbTab     '物料名稱
@@ -234,9 +234,9 @@ Partial Public Class fmAP215
             Else
                 vMatRowDoc = vMatRowDoc & vMatRemark & vbTab     '換算率
             End If
-            ' The opening date fills column 13, which is hidden later, and the serial number fills
-            ' column 14.
-            vMatRowDoc = vMatRowDoc & vBBDate & vbTab & vSerial
+            ' The serial number fills column 13, which is hidden later, and the opening date fills
+            ' column 14 (FGCOL_BBDate).
+            vMatRowDoc = vMatRowDoc & vSerial & vbTab & vBBDate
             fgEdit.AddItem(vMatRowDoc)
             If (vMatPackQty <> 0) Then
                 fgEdit.RowData(fgEdit.Rows - 1) = vMatPackQty

@@ -122,11 +122,11 @@ ErrHand:
         Dim mRS As FitsRS, vRS As FitsRS
 
 
-        Dim mBNum As Integer
+        Dim mBNum As Double
 
-        Dim mRecQty, mScrapQty, mIssueQty, mSendQty, mOthQty, mSCQty, mSaleQty, mAdjustQty As Integer
-        Dim vStr1, vStr2, vStr As Object, mAmt As Integer, mTotAmt As Integer
-        Dim mMatPrice As Integer
+        Dim mRecQty, mScrapQty, mIssueQty, mSendQty, mOthQty, mSCQty, mSaleQty, mAdjustQty As Double
+        Dim vStr1, vStr2, vStr As Object, mAmt As Double, mTotAmt As Double
+        Dim mMatPrice As Double
         Dim mMatUnit As Object
         Dim mMatName As Object
 
@@ -226,7 +226,6 @@ ErrHand:
                     mMatPrice = ValFS(vRS("MatPrice") & "")
                     mMatUnit = vRS("MatUnit") & ""
                 End If
-                ' Price and amount are Integer variables, so fractional results are rounded.
                 ' Example: price 12 × counted 5 adds 60 to the total.
                 If mMatPrice > 0 Then
                     mAmt = mMatPrice * ValFS(mRS("SCQty") & "")

@@ -10,7 +10,8 @@ Partial Public Class fmAP215
     Private Sub cmdUsageCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUsageCheck.Click
         On Error GoTo ErrHand
         Dim PrintLoc As String = "", TestMsg As String = ""
-        ShiftUsageCheck()
+        ' Only in shift mode is the per-shift report printed first.
+        If mvShiftMatRpt = "Y" Then ShiftUsageCheck()
         ' A grid with only its header row has no material to check.
         If fgEdit.Rows = 1 Then Exit Sub
 

@@ -21,6 +21,9 @@ Partial Public Class fmAP215
         Dim RS, RS1 As FitsRS
         Dim vMsg As String
         Dim vszHeader, vszWidth As Object
+        ' The shift checked is the last shift with checks on the count date.
+        vSQL = "Select Max(ShiftID) From OCheck Where CheckDate = @p0"
+        sFilter = goFC.ExecParams(vSQL, CVDate(vSCDate))(0) & ""
         ' A result below 1 means no shift row matched, because row 0 is the grid header.
         Row = fgShift.FindRow(sFilter, 1, 0)
         If Row < 1 Then

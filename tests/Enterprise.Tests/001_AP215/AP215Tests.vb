@@ -239,6 +239,7 @@ Public Class AP215Tests
         Assert.Equal(5.0, Cell(Mat("A"), 9))
         Assert.Equal(35.0, Cell(Mat("A"), 10))
         Assert.Equal("請補貨(40)", mvForm.fgEdit(GridRow(Mat("A")), 12))
+        Assert.Equal(msBB, mvForm.fgEdit(GridRow(Mat("A")), 14))
         ' B: 2 dozen received are 24 pieces; no count before, no sales.
         Assert.Equal(24.0, Cell(Mat("B"), 5))
         Assert.Equal(24.0, Cell(Mat("B"), 10))
@@ -405,6 +406,8 @@ Public Class AP215Tests
     Public Sub PrintCount_A4AndReceiptPrinter()
         MakeData()
         MakeSavedCount()
+        Ins("matlist", "mattype", msTag, "matno", msTag & "4", "matname", Mat("D"), "matunit", "KG", "matprice", 42.5D)
+        Assert.True(New MATRPT With {.SCDate = msSC, .BBDate = msBB, .SCFlag = "", .MatName = Mat("D"), .InQty = 2.5, .SCQty = 6.8, .AdjustQty = 0.5, .StoreID = msTag}.AddNew(goFC))
         OpenForm()
         RunExec()
         mvForm.chkTM88.Checked = False
@@ -412,13 +415,14 @@ Public Class AP215Tests
         Dim ls As String = Report()
         Assert.Contains("盤點期間: " & msBB & " - " & msSC, ls)
         Assert.Contains("|" & Mat("A") & "|20|20|2|1|1|5|33|請補貨(40)|-2|330|", ls)
-        Assert.Contains("庫存總金額: 450", ls)
+        Assert.Contains("庫存總金額: 739", ls)
 
         mvForm.chkTM88.Checked = True
         mvForm.cmdPrint.PerformClick()
         ls = Report()
         Assert.Contains("|" & Mat("A") & "|20|22|6/1|33(-2)|", ls)
-        Assert.Contains("庫存總金額: 450", ls)
+        Assert.Contains("|" & Mat("D") & "|0|2.5|0|6.8(0.5)|", ls)
+        Assert.Contains("庫存總金額: 739", ls)
     End Sub
 
     <Fact>
@@ -491,11 +495,9 @@ Public Class AP215Tests
         Assert.Contains("|" & Mat("A") & "|KG|", Report())
 
         mvForm.fgEdit.Row = GridRow(Mat("A"))
+        ' Outside shift mode no per-shift check (and no dialog) comes first.
         Using dlg As New Dialogs()
-            ' The per-shift check runs first; this store keeps no shifts.
-            dlg.Answer(Of frmSure)(Sub(f) f.cmdYes.PerformClick())
             mvForm.cmdUsageCheck.PerformClick()
-            Assert.Equal(0, dlg.Pending)
         End Using
         Dim ls As String = Report()
         Assert.Contains("檢查物料: " & Mat("A"), ls)
@@ -505,6 +507,28 @@ Public Class AP215Tests
         Assert.Contains("|" & Mat("I") & "|0.5|4|2|", ls)
         Assert.Contains("本期用量: 5", ls)
         Assert.Contains(Mat("A") & " 本期庫存: 25KG", ls)
+    End Sub
+
+    <Fact>
+    Public Sub UsageCheck_InShiftModeTheShiftsReportComesFirst()
+        MakeData()
+        Ins("shift", "shiftid", msTag & "2", "shiftname", "晚班")
+        Ins("ocheck", "checkno", msTag & "C3", "checkdate", mdBase.AddDays(4), "shiftid", msTag & "2")
+        Assert.True(New MATRPT With {.SCDate = msSC, .BBDate = msBB, .SCFlag = msTag & "1", .MatName = Mat("A"), .SCQty = 7, .StoreID = msTag}.AddNew(goFC))
+        Dim lvRestore As Action = SetParam("ShiftMatRpt", "Y")
+        Try
+            OpenForm()
+            RunExec()
+            mvForm.fgEdit.Row = GridRow(Mat("A"))
+            Using dlg As New Dialogs()
+                mvForm.cmdUsageCheck.PerformClick()
+            End Using
+            ' The shift of the count date's checks; its last count is the same day's earlier shift.
+            Assert.Contains(Application.OpenForms.OfType(Of frmVSPBlank)(), Function(f) f.vsp.Paragraph = "上次盤點: " & msSC & " 班別:" & msTag & "1 庫存:7")
+        Finally
+            lvRestore()
+            Query("DELETE FROM shift WHERE shiftid = @p0 RETURNING rno", msTag & "2")
+        End Try
     End Sub
 
     <Fact>
