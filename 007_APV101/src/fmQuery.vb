@@ -262,8 +262,8 @@ ErrorHandler:
 
 
         If Trim$(txtAgeB.Text) <> "" Then
-            ' The lower age box sets the latest birth date. With the age boxes set to 20 and 30,
-            ' birth dates fall between 30 and 20 years before now.
+            ' txtAgeB is the upper age box (right of txtAgeE on screen) and sets the earliest birth date,
+            ' txtAgeE the latest. With ages 20 to 30, birth dates fall between 30 and 20 years before now.
             vAgeDate = DateAdd("yyyy", ValFS(txtAgeB.Text) * -1, System.DateTime.Now)
             sWhere &= " And BirthDate >= " & QuotStr(vAgeDate, False)
         End If
