@@ -91,11 +91,11 @@ Partial Public Class fmMain
             WriteAPLog(App.EXEName, _T("進貨檔寫入", ""), lsMsg, Nothing)
         End If
 
-        ' PerformClick runs the upload before this method continues. The upload exports every
+        ' cmdSendBHQ_Click runs the upload before this method continues. The upload exports every
         ' MATORDER row for the date, not only this shift or material type. It runs only when the
         ' order save, and the receiving copy if enabled, both succeeded.
         If chkDDMOSend.Checked Then
-            cmdSendBHQ.PerformClick()
+            cmdSendBHQ_Click(cmdSendBHQ, New System.EventArgs())
         End If
 
         ' The grid is locked only after a full success. The ivory background marks it as saved.

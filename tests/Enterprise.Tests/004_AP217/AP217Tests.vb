@@ -259,9 +259,9 @@ Public Class AP217Tests
         AddMat("02", "B", "box", 20, "*6")
         AddMat("03", "C", "pc", 1, "X")
         goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty, remark) VALUES (" & goFC.QuotDate(DayText(2)) & ", '1', '02', " & QuotStr(Mat("B")) & ", 4, 'r')")
-        Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+        Using ftp As TestHost = TestHost.Ftp(Path.Combine(mvDir, "ftp")), frm As fmMain = OpenMain("N", FtpIni(ftp)), dlg As New Dialogs()
             SetOption(frm.chkAutoIO, True)
-            SetOption(frm.chkDDMOSend, False)
+            SetOption(frm.chkDDMOSend, True)
             frm.txtOrderDate.Text = DayText(2)
             frm.cmdOrder.PerformClick()
             Dim fg As C1FlexGridClassic = frm.fgOrder
@@ -283,9 +283,11 @@ Public Class AP217Tests
             Assert.True(fg.FinishEditing())
             Assert.Equal("120", CStr(fg(liRowB, 7)))
 
-            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg).Answer(Of AP217.frmMsg)(AddressOf Msg)
             frm.cmdSaveOrder.PerformClick()
-            Assert.Equal({"進貨日期:" & DayText(2) & " " & mvType}, mvMsgs.ToArray())
+            Dim lsName As String = "DDMO" & mvDay.AddDays(2).ToString("yyyyMMdd") & "_S01.txt"
+            Assert.Equal({"傳送訂貨檔完成:" & lsName, "進貨日期:" & DayText(2) & " " & mvType}, mvMsgs.ToArray())
+            Assert.Contains("S01," & DayText(2) & "," & mvDay.AddDays(2).ToString("yyyyMMdd") & "," & Mat("B") & ",6,", File.ReadAllText(Path.Combine(ftp.Folder, lsName)))
             Assert.Equal({"01|" & Mat("A") & "|3||" & mvDay.AddDays(2).ToString("yyyyMMdd"), "02|" & Mat("B") & "|6|r|" & mvDay.AddDays(2).ToString("yyyyMMdd")},
                          Rows("SELECT matno, matname, qty, remark, orderno FROM matorder WHERE orderdate = " & goFC.QuotDate(DayText(2)) & " ORDER BY matno").ToArray())
             Assert.Equal({"01|" & Mat("A") & "|3|" & mvType & "|kg|12.5", "02|" & Mat("B") & "|6|" & mvType & "|box|20"},
