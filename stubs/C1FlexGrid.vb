@@ -920,7 +920,10 @@ Namespace C1.Win.C1FlexGrid.Classic
             If ExplorerBar = ExplorerBarSettings.flexExSort AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < mvFixedRows AndAlso e.ColumnIndex >= 0 Then mpSort(e.ColumnIndex)
         End Sub
 
+        ' A tap on the current cell has started the DataGridView's editor; cancelled, it writes nothing
+        ' back over the value the Click handler (a keypad) sets.
         Private Sub mvGrid_Click(sender As Object, e As EventArgs) Handles mvGrid.Click
+            If mvGrid.IsCurrentCellInEditMode Then mvGrid.CancelEdit()
             OnClick(e)
         End Sub
 

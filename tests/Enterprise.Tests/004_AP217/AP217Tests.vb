@@ -454,6 +454,8 @@ Public Class AP217Tests
             Tap(fg, liRowA, 4)
             Assert.Equal("7", CStr(fg(liRowA, 4)))
             dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "1"))
+            Tap(fg, liRowA, 4)
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "1"))
             dlg.Answer(Of AP217.frmCombo)(Sub(f)
                                               f.fgCode.Row = GridRow(f.fgCode, 0, "S01")
                                               f.cmdOK.PerformClick()
@@ -468,7 +470,7 @@ Public Class AP217Tests
 
             frm.cmdAddNew.PerformClick()
             Assert.Equal(0, dlg.Pending)
-            Assert.Equal({"|01|7|0|old|11|" & mvType, "|02|0|1|本店|5|" & mvType},
+            Assert.Equal({"|01|8|0|old|11|" & mvType, "|02|0|1|本店|5|" & mvType},
                          Rows("SELECT mationo, matno, inqty, sinqty, remark, matprice, mattype FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY matno").ToArray())
             Assert.Equal(EditableSettings.flexEDNone, fg.Editable)
             Assert.Equal("重轉DD檔完成: " & DayText(0), frm.lblMsg.Text)
