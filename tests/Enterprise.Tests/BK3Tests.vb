@@ -42,17 +42,17 @@ Public Class BK3Tests
     End Sub
 
     <Fact>
-    Public Sub FixRestoreDup_KeepsTheOldestCopyOfEachNumber()
+    Public Sub FixRestoreDup_KeepsTheNewestCopyOfEachNumber()
         AddCheck("S1", "10:00", 10, 1)
         AddCheck("S1", "10:00", 10, 1)
         AddCheck("S2", "10:00", 20, 1)
         For Each liList As Integer In {1, 1, 2}
             goFC.Execute("INSERT INTO orderi (opdate, orderpid, listno) VALUES (" & goFC.QuotDate(mvDay) & ", 'P1', " & liList & ")")
         Next
-        Dim lsFirst As String = goFC.Execute("SELECT min(rno) FROM ocheck WHERE opdate = " & goFC.QuotDate(mvDay))(0)
+        Dim lsLast As String = goFC.Execute("SELECT max(rno) FROM ocheck WHERE checkno = 'S1' AND opdate = " & goFC.QuotDate(mvDay))(0)
         bmBK3.FixRestoreDup(bmBase.FormatFS(mvDay, "yyyy-MM-dd"))
         Dim lrs As FitsRS = goFC.Execute("SELECT rno, checkno FROM ocheck WHERE opdate = " & goFC.QuotDate(mvDay) & " ORDER BY rno")
-        Assert.Equal(lsFirst, lrs(0))
+        Assert.Equal(lsLast, lrs(0))
         Assert.Equal("S1", lrs(1))
         lrs.MoveNext()
         Assert.Equal("S2", lrs(1))

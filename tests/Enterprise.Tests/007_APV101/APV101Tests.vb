@@ -159,6 +159,14 @@ Public Class APV101Tests
         Assert.Equal(mvTag & "1", mvForm.txtCustNO.Text)
         Assert.Equal("1980/05/12", mvForm.txtBirthDate.Text)
 
+        ' An age range as the screen takes it: 40 in the box left of -至- (txtAgeE), 50 in the right one (txtAgeB).
+        Query(Sub(f)
+                  f.txtAgeE.Text = "40"
+                  f.txtAgeB.Text = "50"
+              End Sub)
+        Assert.Equal(2, mvForm.fgList.Rows)
+        Assert.Equal(mvTag & "1", mvForm.txtCustNO.Text)
+
         ' Clear empties the filters; Cancel leaves the list as it was.
         Using dlg As New Dialogs()
             dlg.Answer(Of fmQuery)(Sub(f)
