@@ -745,11 +745,30 @@ Namespace C1.Win.C1FlexGrid.Classic
                 value = Math.Max(mvFixedRows, Math.Min(value, mvGrid.RowCount - 1))
                 mvTopRow = value
                 Try
-                    If value >= mvFixedRows AndAlso mvGrid.Rows(value).Visible Then mvGrid.FirstDisplayedScrollingRowIndex = value
+                    If value >= mvFixedRows AndAlso mvGrid.Rows(value).Visible Then
+                        mvGrid.FirstDisplayedScrollingRowIndex = value
+                        If mvMonoVScroll IsNot Nothing Then mpMonoScrollTo(value)
+                    End If
                 Catch
                 End Try
             End Set
         End Property
+
+        ' Mono's DataGridView only stores FirstDisplayedScrollingRowIndex: it paints from its own
+        ' first_row_index, which its vertical scroll bar's handler moves (by the rows' pixel offset).
+        Private Shared ReadOnly mvMonoVScroll As Reflection.MethodInfo = GetType(DataGridView).GetMethod("OnVScrollBarScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly mvMonoFirstRow As Reflection.FieldInfo = GetType(DataGridView).GetField("first_row_index", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        ''' <summary>Moves Mono's scroll bar and first painted row to the row, as its own scrolling does; the first scrollable row scrolls home, fixed rows shown.</summary>
+        Private Sub mpMonoScrollTo(ByVal piRow As Integer)
+            Dim liOffset As Integer = 0
+            For i As Integer = 0 To If(piRow > mvFixedRows, piRow - 1, -1)
+                If mvGrid.Rows(i).Visible Then liOffset += mvGrid.Rows(i).Height
+            Next
+            Dim lvBar As ScrollBar = CType(GetType(DataGridView).GetProperty("VerticalScrollBar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(mvGrid), ScrollBar)
+            lvBar.Value = Math.Max(lvBar.Minimum, Math.Min(liOffset, lvBar.Maximum))
+            mvMonoVScroll.Invoke(mvGrid, {lvBar, New ScrollEventArgs(ScrollEventType.ThumbPosition, liOffset, ScrollOrientation.VerticalScroll)})
+        End Sub
 
         ''' <summary>Column under the mouse at the last mouse event over the grid, -1 if none.</summary>
         Public ReadOnly Property MouseCol As Integer
@@ -811,7 +830,8 @@ Namespace C1.Win.C1FlexGrid.Classic
         End Sub
 
         Private Sub mvGrid_Scroll(sender As Object, e As ScrollEventArgs) Handles mvGrid.Scroll
-            If mvGrid.FirstDisplayedScrollingRowIndex >= 0 Then mvTopRow = mvGrid.FirstDisplayedScrollingRowIndex
+            Dim liFirst As Integer = If(mvMonoFirstRow IsNot Nothing, CInt(mvMonoFirstRow.GetValue(mvGrid)), mvGrid.FirstDisplayedScrollingRowIndex)
+            If liFirst >= 0 Then mvTopRow = Math.Max(mvFixedRows, liFirst)
         End Sub
 #End Region
 

@@ -386,13 +386,24 @@ Public Class AP217Tests
             Assert.Equal(12, fg.Row)
             frm.txtQryText2.Text = "29"
             Assert.Equal("MatNo:29 Row:29", frm.lblMsg.Text)
+            Dim dgv As DataGridView = CType(fg.Controls(0), DataGridView)
+            Dim FirstShown As Func(Of Integer) = Function() Enumerable.Range(0, dgv.RowCount).First(Function(r) dgv.GetCellDisplayRectangle(0, r, False).Height > 0)
             frm.txtQryText2.Text = "nothing like it"
             Assert.Equal(1, fg.Row)
+            Assert.Equal(0, FirstShown())
             frm.cmdDown2.PerformClick()
             frm.cmdDown2.PerformClick()
             Assert.Equal(3, fg.TopRow)
+            Assert.Equal(3, FirstShown())
             frm.cmdUP2.PerformClick()
             Assert.Equal(2, fg.TopRow)
+            Assert.Equal(2, FirstShown())
+            ' the mouse wheel scrolls the grid itself: 下移 goes on from the row it shows
+            GetType(DataGridView).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {New MouseEventArgs(MouseButtons.None, 0, 5, 5, -120)})
+            Dim liShown As Integer = FirstShown()
+            Assert.True(liShown > 2)
+            frm.cmdDown2.PerformClick()
+            Assert.Equal(liShown + 1, FirstShown())
         End Using
     End Sub
 
