@@ -31,6 +31,7 @@ Partial Public Class fmAP215
 
 DoneErr:
         On Error Resume Next
+        fgEdit.FixedRows = 1
         Exit Sub
 
 ErrPart:
