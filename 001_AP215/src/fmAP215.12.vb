@@ -80,7 +80,7 @@ Partial Public Class fmAP215
                     strMsg = ""
                     strMsg = strMsg & prodNo & "#"
                     strMsg = strMsg & MaterialNo & "#"
-
+                    strMsg = strMsg & SCQty & "#"
                     strMsg = strMsg & ";"
                     .AddTable(strTableWidth, strTableTitle, strMsg, Color.Yellow, "", True)
                     VP.AddFGLine(strMsg)
