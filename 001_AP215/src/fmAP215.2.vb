@@ -10,6 +10,7 @@ Partial Public Class fmAP215
     Inherits System.Windows.Forms.Form
 
     Dim msVER_ID As String = "U.220929"
+    Private moToolTip As ToolTip = New ToolTip()
 
     Private Sub initForm()
         On Error GoTo ErrorHandler
@@ -18,7 +19,7 @@ Partial Public Class fmAP215
         C1SizerLight1.Enabled = False
         Me.Cursor = Cursors.WaitCursor
         bmBase.DoEvents()
-        Dim oToolTip As ToolTip = New ToolTip()
+        Dim oToolTip As ToolTip = moToolTip
         oToolTip.SetToolTip(Me.lblProgID, App.UpdateDate)
         Me.Text = ""
         Call bmBase.initCaption(Me, False)
@@ -135,6 +136,8 @@ Partial Public Class fmAP215
         C1SizerLight1.Enabled = True
 InitExit:
         On Error Resume Next
+        Me.Cursor = Cursors.Default
+        C1SizerLight1.Enabled = True
         Exit Sub
 
 ErrorHandler:
@@ -245,7 +248,7 @@ ErrorHandler:
         Dim lsFile As String = System.IO.Path.GetFileName(lsExe)
         Dim fiCurr As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(lsPath + "\" + lsFile)
         Dim fileDate = fiCurr.CreationTime
-        Dim oToolTip As ToolTip = New ToolTip()
+        Dim oToolTip As ToolTip = moToolTip
         oToolTip.SetToolTip(Me.lblProgID, fileDate)
 ConfirmExit:
         On Error Resume Next
