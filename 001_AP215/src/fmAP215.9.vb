@@ -330,11 +330,11 @@ Partial Public Class fmAP215
 ExitHand:
         On Error Resume Next
         Exit Sub
-' ErrorProc reports the error. Resume Next then carries on from the statement after the failing
-' one, so the preview is still built and shown.
+' ErrorProc reports the error. Resume ExitHand then leaves the procedure, so no partial
+' preview is shown.
 ErrHand:
         ErrorProc("fmBK0215_ShiftUsageCheck")
-        Resume Next
+        Resume ExitHand
     End Sub
 
 End Class
