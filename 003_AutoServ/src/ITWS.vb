@@ -256,8 +256,8 @@ ErrHandle:
         If Not _AllowWork Then Exit Function
 
         loMsg.Type = MessageType.Auth
-        ' The values are appended to the form body as they are, without URL encoding.
-        loMsg.RequestData = "grant_type=password&username=" + _UBNO + "&password=" + _ApiKey
+        ' The values are URL-encoded before they are appended to the form body.
+        loMsg.RequestData = "grant_type=password&username=" + HttpUtility.UrlEncode(_UBNO, Encoding.UTF8) + "&password=" + HttpUtility.UrlEncode(_ApiKey, Encoding.UTF8)
 
         lsMsg = ""
         If Not MessagePost(loMsg) Then
@@ -330,7 +330,7 @@ ErrHandle:
             loRequest.Headers.Add("Authorization", _TokenType + " " + _Token)
         End If
         ' The key is masked before logging because it is part of both request bodies.
-        WriteLog("SendData = " & Replace(puData.RequestData, _ApiKey, "***"))
+        WriteLog("SendData = " & Replace(Replace(puData.RequestData, _ApiKey, "***"), HttpUtility.UrlEncode(_ApiKey, Encoding.UTF8), "***"))
         laSendData = Encoding.UTF8.GetBytes(puData.RequestData)
         loRequest.ContentLength = laSendData.Length
 
@@ -354,6 +354,9 @@ ErrHandle:
 
 ErrExit:
         On Error Resume Next
+        If loReader IsNot Nothing Then loReader.Close()
+        If loResponse IsNot Nothing Then loResponse.Close()
+        If loprocess IsNot Nothing Then loprocess.Close()
         Exit Function
 ErrHandle:
         ErrorSave("ITWS.MessagePost", "")
