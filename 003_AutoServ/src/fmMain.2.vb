@@ -56,9 +56,8 @@ Partial Public Class fmMain
 
 ErrHand:
         bmBase.ErrorSave("startPosRob", "")
-        ' Resume Next goes on after the failing statement, so a failed start is still followed by
-        ' the "started" log line.
-        Resume Next
+        ' Leaves after saving the error, so a failed start is not followed by the "started" log line.
+        Exit Sub
     End Sub
 
     ''' <summary>
