@@ -307,6 +307,10 @@ L1:
         If IsNothing(gCnt) Then
             If ConnectADO(gCntStr, gCnt, 7) = False Then
                 sMsg = "Error Connect "
+                writeFG(_T("啟動服務", ""), sMsg)
+                gCnt = Nothing
+                cmdExec.Visible = True
+                GoTo LEND
             End If
             sMsgX = "Mode:" & CStr(gCnt.Mode)
             goFC = New FitsConnection(gCnt, gCntStr)
