@@ -42,15 +42,16 @@ Partial Public Class fmMain
         vSQL += "   , Sum(PayAmt4) as SumPayAmt4 "
         vSQL += "   , Sum(Tax) as TaxAmt"
         vSQL += "   , Sum(CheckAmt) as CheckAmt"
+        vSQL += "   , Count(*) as CheckCnt"
         vSQL += " From OCHECK"
         vSQL += " Where OPDate = " & goFC.QuotDate(psOPDate)
         vSQL += "   AND BillTime <> '' "
 
         Dim oRS As FitsRS = goFC.Execute(vSQL)
 
-        ' If no row comes back, the message is written and the method returns before the workbook
-        ' is touched.
-        If oRS.EOF Then
+        ' If no closed check matched, the message is written and the method returns before the
+        ' workbook is touched.
+        If oRS.EOF OrElse bmBase.ValFS(oRS.Item("CheckCnt") & "") = 0 Then
             sMsg = _T("沒有當日交易資料", "") + ":" + psOPDate
             writeFG(_T("GenDE2_XLS", ""), sMsg)
             Exit Sub
