@@ -45,7 +45,7 @@ Partial Public Class fmMain
         vSQL = vSQL & "   AND BillTime <> '' "
 
         rs = goFC.Execute(vSQL)
-        If rs.EOF Then
+        If rs.EOF OrElse (rs.Item("CheckAmt") & "") = "" Then
             sStr = _T("沒有當日交易資料", "") & ":" & psOPDate
             Call writeFG(_T("GenDE_XLS"), sStr)
             GoTo ExitSub
@@ -88,7 +88,7 @@ Partial Public Class fmMain
             Dim iDiscAmt As Decimal
 
             ' Appending "" turns a NULL sum into an empty string before ValFS, which happens when
-            ' no checks match the date.
+            ' a column is NULL on every settled check.
             DRowAmt = ValFS(rs.Item("CheckOrderAmt") & "")
             CRowAmt = ValFS(rs.Item("ServiceAmt") & "")
             DCRowAmt = ValFS(rs.Item("DiscountAmt") & "")
@@ -147,8 +147,12 @@ Partial Public Class fmMain
             vSQL = vSQL & " Group By TypeNo, ItemName "
             rs = goFC.Execute(vSQL)
             ' Discount lines carry negative amounts, so the sign is flipped to add them to comps
-            ' as a positive value. Only the first grouped row is read.
-            If rs.EOF Then iDiscAmt = 0 Else iDiscAmt = ValFS(rs.Item("SumAmt") & "") * (-1)
+            ' as a positive value. All grouped rows are added.
+            iDiscAmt = 0
+            While Not rs.EOF
+                iDiscAmt = iDiscAmt + ValFS(rs.Item("SumAmt") & "") * (-1)
+                rs.MoveNext()
+            End While
 
             'Comps & Discounts  
             DCRowAmt = DCRowAmt + iFreeAmt + iDiscAmt
@@ -194,7 +198,7 @@ Partial Public Class fmMain
             Call .MergedCells.Add(New XLCellRange(8, 8, 1, 3))
 
             'Net sales 當日淨收
-            TotNetAmt = TotRvAmt
+            TotNetAmt = TotRvAmt - TotCRowAmt
             .Item(9, 0).Value = "Net sales 當日淨收"
             .Item(9, 1).Value = TotNetAmt
             .Item(9, 4).Value = sPercent
@@ -248,7 +252,7 @@ Partial Public Class fmMain
 
                 iPercSum = 0
                 If TotAmt <= 0 Then
-                    iPercSum = ""
+                    iPercSum = 0
                 Else
                     ' Shares are rounded to one decimal only when they are not whole. For example,
                     ' 1000 of 3000 shows "33.3%" and 750 of 3000 shows "25%".
@@ -281,7 +285,7 @@ Partial Public Class fmMain
 
                 iPercSum = 0
                 If TotAmt <= 0 Then 'DivByZero
-                    iPercSum = ""
+                    iPercSum = 0
                 Else
                     iPercSum = iAmt * 100 / TotAmt
                     If (iPercSum <> Int(iPercSum)) Then
@@ -722,7 +726,7 @@ EHandle:
 
         sMailTo2 = goFC.Param("AP7EMail2", "")
         If Not (sMailTo2 = "") Then
-            sTo = sTo & sMailTo2   '多一個
+            sTo = sTo & "," & sMailTo2   '多一個
         End If
 
         sMailServer = "reports@mailhost.example"
