@@ -628,8 +628,7 @@ ProcErr:
         ' file resets it.
         Dim loFileInfo As FileInfo = My.Computer.FileSystem.GetFileInfo(lsDir & "\" & psFileN)
         Dim psMsg As Object = loFileInfo.CreationTime
-        ' A new ToolTip is created on every click.
-        Dim loTip As New ToolTip()
+        Dim loTip As ToolTip = moToolTip
         loTip.SetToolTip(lblProgID, CStr(psMsg))
 
 ExitProc:
@@ -640,4 +639,6 @@ ProcErr:
         Resume ExitProc
         Exit Sub
     End Sub
+    ' One ToolTip serves the start-up text and every click on lblProgID.
+    Private moToolTip As New ToolTip()
 End Class
