@@ -159,6 +159,9 @@ L1:
             IO.Directory.CreateDirectory(pth)
         End If
         DoEvents()
+        For Each lsTMP In lst
+            System.IO.File.Copy(lsTMP, pth & "/" & GetFileName(lsTMP))
+        Next
         Dim zipFile As New C1ZipFile
         Dim zz As String = App.Path & "\CustData.zip"
         zipFile.Create(zz)
