@@ -173,11 +173,11 @@ Partial Public Class fmMain
         ' The path is relative to the program folder, one level up in DAT.
         txtSendFileDir.Text = App.Path & "\..\DAT\MatOrder.txt"
 
+GoExit:
+        On Error Resume Next
         Me.Cursor = Cursors.Default
         DoEvents()
         C1SizerLight1.Enabled = True
-GoExit:
-        On Error Resume Next
         Exit Sub
 
 ErrorHandler:
