@@ -416,10 +416,13 @@ ErrHand:
         If mvShiftMatRpt = "Y" Then
             lsSQL = lsSQL & " and orderno = " & QuotStr(txtShiftID.Text, False)
         End If
+        If lsMatType <> "" Then
+            lsSQL = lsSQL & " AND o.MatName in ( Select MatName From MatList Where MatType = @p0 ) "
+        End If
         lsSQL = lsSQL & " And Qty <> 0 "
         lsSQL = lsSQL & "  Order By o.RNo "
         WriteLog(lsSQL)
-        lrsData = goFC.Execute(lsSQL, 0)
+        lrsData = goFC.ExecParams(lsSQL, 0, lsMatType)
         lsBuffer = ""
         With pfrmPrint.vsp
             .StartDoc()
@@ -508,10 +511,13 @@ ErrHand:
         If mvShiftMatRpt = "Y" Then
             vSQL = vSQL & " and orderno = " & QuotStr(txtShiftID.Text, False)
         End If
+        If pvMatType <> "" Then
+            vSQL = vSQL & " AND o.MatName in ( Select MatName From MatList Where MatType = @p0 ) "
+        End If
         vSQL = vSQL & " And Qty <> 0 "
         vSQL = vSQL & "  Order By o.RNo "
 
-        lrsData = goFC.Execute(vSQL, 0)
+        lrsData = goFC.ExecParams(vSQL, 0, pvMatType)
         lsBuffer = ""
 
         With pfrmPrint.vsp
