@@ -178,11 +178,11 @@ ErrHandle:
                     Call DisplblMsg(lblMsg, vErrMsg, 0)
                     WriteAPLog(App.EXEName, _T("重轉DD檔", ""), vErrMsg, Nothing)
                 End If
+                '===============
+                vErrMsg = _T("重轉DD檔完成: ", "") & vOPDate
+                Call DisplblMsg(lblMsg, vErrMsg, 0)
+                WriteAPLog(App.EXEName, _T("重轉DD檔", ""), vErrMsg, Nothing)
             End If
-            '===============
-            vErrMsg = _T("重轉DD檔完成: ", "") & vOPDate
-            Call DisplblMsg(lblMsg, vErrMsg, 0)
-            WriteAPLog(App.EXEName, _T("重轉DD檔", ""), vErrMsg, Nothing)
         End If
         '====================================================
         mvUpdateFlag = False
