@@ -15,6 +15,7 @@ Public Class fmDBEditMD
     ''' space.
     ''' </summary>
     Dim mvQuerySQL
+    Dim moToolTip As New ToolTip()
     Sub SetInitMode()
         On Error GoTo SetInitModeErr
 
@@ -80,7 +81,7 @@ EnableEditErr:
         'Init Form Display Resource
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         DoEvents()
-        Dim ToolTip1 As New ToolTip()
+        Dim ToolTip1 As ToolTip = moToolTip
         ' The tooltip starts with App.UpdateDate; clicking lblProgID replaces it with the file
         ' creation time.
         ToolTip1.SetToolTip(Me.lblProgID, App.UpdateDate)
@@ -324,7 +325,7 @@ SetUpdateModeErr:
         Dim result As Object
         result = aFileInfo.CreationTime
 
-        Dim ToolTip1 As New ToolTip()
+        Dim ToolTip1 As ToolTip = moToolTip
         ToolTip1.SetToolTip(Me.lblProgID, result)
 
 
@@ -778,7 +779,7 @@ ExecDelete_Err:
         If fgList.Rows <= 1 Then
             vMsg = _T("沒有資料 ", "")
             lblMsg.Text = vMsg
-            Exit Sub
+            GoTo cmdDelete_Click_Exit
         End If
         vMsg = _T("確定要刪除本筆資料嗎", "")
         If Not frmSure.ShowMsg(vMsg, "", True) Then
@@ -836,10 +837,10 @@ cmdDelete_Click_Err:
 
         On Error GoTo fgList_AfterRowColChange_Err
 
+        ' The Static value keeps the last displayed row between events, so DataDisp runs only
+        ' when the row really changes and column moves do not reload the fields.
+        Static lngRow As Integer
         If mvFormMode = "BROWSEMODE" Then
-            ' The Static value keeps the last displayed row between events, so DataDisp runs only
-            ' when the row really changes and column moves do not reload the fields.
-            Static lngRow As Integer
             If lngRow <> fgList.Row Then
                 DataDisp()
                 lngRow = fgList.Row
@@ -848,6 +849,8 @@ cmdDelete_Click_Err:
             If Not fgList.RowIsVisible(fgList.Row) Then
                 fgList.ShowCell(fgList.Row, 0)
             End If
+        Else
+            lngRow = fgList.Row
         End If
 fgList_AfterRowColChange_Exit:
         On Error Resume Next
