@@ -552,7 +552,7 @@ L1:
         If fgList.Rows <= 1 Then
             lvMsg = _T("沒有資料 ", "")
             lblMsg.Text = lvMsg
-            Exit Sub
+            GoTo L0
         Else
             lvMsg = _T("確定要刪除本筆資料嗎", "")
             ' Cancelling the confirmation goes to L0, which enables the button again.
