@@ -66,8 +66,10 @@ LocalError:
                     lblMsg.Text = _T("資料修改失敗", "")
                     cmdExec.Enabled = True
                 End If
-            ' In any other mode, such as PRINTCFGMODE, nothing is saved and Exec is simply turned
-            ' back on.
+
+            Case Is = "PRINTCFGMODE"
+                SetBrowseMode()
+            ' In any other mode nothing is saved and Exec is simply turned back on.
             Case Else
                 cmdExec.Enabled = True
         End Select
@@ -104,6 +106,9 @@ LocalError:
                 ' mode is restored, which discards what was typed.
                 DataDisp()
                 ExecLockRelease()
+                SetBrowseMode()
+
+            Case Is = "PRINTCFGMODE"
                 SetBrowseMode()
         End Select
 ExitSub:
@@ -385,6 +390,7 @@ LocalError:
         DisplblMsg(lblMsg, lvRes, 0)
 ExitSub:
         On Error Resume Next
+        fgList.FixedRows = 1
         Exit Sub
 LocalError:
         ErrorProc("cmdSaveCSV_Click")
@@ -468,7 +474,7 @@ LocalError:
             lvHead = ""
         End If
 
-        lvHead = "CU"
+        If lvHead = "" Then lvHead = "CU"
 
         lvRes = _T("設定建置碼設定參數(CustNoHead): ", "") & lvHead
         DisplblMsg(lblMsg, lvRes, 0)
