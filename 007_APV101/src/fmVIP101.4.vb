@@ -254,6 +254,9 @@ ErrHandler:
         vVipPointI = 0
         If fgVIPPoint.Rows > 1 Then
             vVipPointI = fgVIPPoint.Aggregate(C1.Win.C1FlexGrid.AggregateEnum.Sum, 1, 5, fgVIPPoint.Rows - 1, 5)    '--額外點數
+            For iRow As Integer = 1 To fgVIPPoint.Rows - 1
+                If fgVIPPoint.RowData(iRow) = -1 Then vVipPointI = vVipPointI - ValFS(fgVIPPoint(iRow, 5) & "")
+            Next
         End If
         vUnSettlePoint = vUnSettlePoint + vVipPointI
 
@@ -528,6 +531,7 @@ ErrHandler:
             If vVIPPointI.AddNew(FitsDB.goFC) = False Then                   '--新增記錄
                 vMsg = _T("無法結轉點數到VIPPointI中")
                 frmMsg.ShowMsg(vMsg)
+                GoTo Ending
             End If
             ' Moves every remaining point row of the old number to the new one.
             vSQL = "UPDATE VIPPointI Set VIPNo = " & QuotStr(vVIPNoNew)
