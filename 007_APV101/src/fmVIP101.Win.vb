@@ -337,7 +337,8 @@ Err_:
         Exit Function
 Err_:
         ErrorProc("ExecQuery")
-        ' After an error, execution goes on with the next statement of this function.
-        Resume Next
+        ' After an error, the function stops here and returns False.
+        ExecQuery = False
+        Exit Function
     End Function
 End Class
