@@ -213,7 +213,7 @@ ErrHand:
 
         lsValue = ""
         lsCmd = ""
-        Dim loToolTip As New ToolTip
+        Dim loToolTip As ToolTip = moToolTip
         loToolTip.SetToolTip(lblProgID, App.UpdateDate())
 
         lblProgID.Text = msVersionID
