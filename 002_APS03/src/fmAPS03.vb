@@ -17,6 +17,7 @@ Public Class fmAPS03
     Inherits System.Windows.Forms.Form
 
     Dim msVER_ID As String = "U.200322"
+    Dim moToolTip As New ToolTip
     Dim mvFormMode As Object
     ''' <summary>
     ''' Holds the SELECT with no ORDER BY or WHERE, so ExecQuery can append an ordering and
@@ -107,7 +108,7 @@ Label1:
         ' Lets the wait cursor paint before the query starts.
         DoEvents()
 
-        Dim d As New ToolTip
+        Dim d As ToolTip = moToolTip
         With d
             d.SetToolTip(lblProgID, App.UpdateDate)
         End With
@@ -422,7 +423,7 @@ Label1:
 
         _FOJ = oFileInfo.CreationTime
 
-        Dim d As New ToolTip
+        Dim d As ToolTip = moToolTip
         With d
             d.SetToolTip(lblProgID, _FOJ)
         End With

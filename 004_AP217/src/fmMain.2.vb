@@ -2,6 +2,7 @@ Partial Public Class fmMain
     Inherits System.Windows.Forms.Form
 
     Private msVER_ID As String = "U.220929"
+    Private moToolTip As New ToolTip()
 
     Private Sub initForm()
         On Error GoTo ErrorHandler
@@ -13,7 +14,7 @@ Partial Public Class fmMain
         Me.Cursor = Cursors.WaitCursor
         DoEvents()
 
-        Dim tip As New ToolTip()
+        Dim tip As ToolTip = moToolTip
         ' The startup tooltip shows App.UpdateDate. A click replaces it with the file creation
         ' time of the executing assembly.
         tip.SetToolTip(lblProgID, App.UpdateDate)
@@ -335,7 +336,7 @@ ErrorHandler:
 
         Dim fi As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(path & "\" & filename)
         arg = fi.CreationTime
-        Dim tip As New ToolTip()
+        Dim tip As ToolTip = moToolTip
         tip.SetToolTip(lblProgID, CType(arg, String))
 
 GoExit:

@@ -7,6 +7,7 @@ Imports System.IO
 ''' </summary>
 Public Class fmAPV201
     Private msVER_ID As String = "U.220929"
+    Private moToolTip As New ToolTip
     ''' <summary>
     ''' Grid column indexes. They must follow the order of the header passed to FGSetHeader in
     ''' initForm and the tab-separated fields built in cmdQuery, 20 columns (0-19) in all.
@@ -36,7 +37,7 @@ Public Class fmAPV201
         ' step does not stop the rest of initialization. Every handler in this form uses the same
         ' pattern.
         On Error GoTo errHandle
-        Dim ToolTip1 As New ToolTip
+        Dim ToolTip1 As ToolTip = moToolTip
         Dim ctl As Control
         C1SizerLight1.Enabled = False
 
@@ -185,7 +186,7 @@ errHandle:
         Dim msFolder As String
         Dim msPath As String
         Dim vFile As String
-        Dim ToolTip1 As New ToolTip
+        Dim ToolTip1 As ToolTip = moToolTip
 
         msFolder = Application.StartupPath
         msPath = System.Reflection.Assembly.GetExecutingAssembly.Location
