@@ -685,7 +685,7 @@ ErrHand:
         On Error GoTo ErrHand
         vs = Trim(txtEMail.Text)
         FitsDB.SetParamValue("AP7EMail", vs)
-        msEMailList = vs & goFC.Param("AP7EMail2", "")
+        msEMailList = vs & "," & goFC.Param("AP7EMail2", "")
         vs = _T("已設定", "") & " AP7EMail:" & vs
         writeFG("AP7EMail", vs)
         DisplblMsg(lblMsg, vs)

@@ -403,9 +403,8 @@ L1:
         msEMailList = goFC.Param("AP7EMail", "")
         sMR = goFC.Param("AP7EMail2", "")
         If sMR <> "" Then
-            ' The second list is appended as-is, so any separator must already be in the stored
-            ' values.
-            msEMailList = msEMailList & sMR
+            ' The second list is appended after a comma.
+            msEMailList = msEMailList & "," & sMR
         End If
         writeFG("AP7EMail", msEMailList)
 
