@@ -174,6 +174,7 @@ ErrorHandler:
 
 ExitHandler:
         On Error Resume Next
+        fgEdit.FixedRows = 1
         Exit Sub
 ErrorHandler:
         ErrorProc("cmdSaveFGEdit_Click")
