@@ -138,13 +138,13 @@ Label1:
         ' switches to browse mode when rows come back.
         SetInitMode()
         ExecQuery()
-        Cursor = Cursors.Default
-        DoEvents()
-        Me.C1SizerLight1.Enabled = True
 
 Label0:
 
         On Error Resume Next
+        Cursor = Cursors.Default
+        DoEvents()
+        Me.C1SizerLight1.Enabled = True
         Exit Sub
 Label1:
         ErrorProc("initForm")

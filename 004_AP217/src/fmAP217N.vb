@@ -666,9 +666,9 @@ ErrHandler:
         C1SizerLight1.Enabled = True
         Me.WindowState = FormWindowState.Maximized
         KeyPreview = True
-        Cursor = Cursors.Default
 ExitProc:
         On Error Resume Next
+        Cursor = Cursors.Default
         Exit Sub
 ErrHandler:
         ErrorProc("InitForm")

@@ -102,12 +102,12 @@ EnableEditErr:
         ' ExecQuery load every record without prompting for a condition.
         SetInitMode()
         ExecQuery()
-        Me.Cursor = Cursors.Default
-        DoEvents()
-        Me.C1SizerLight1.Enabled = True
 
 initFormEXIT:
         On Error Resume Next
+        Me.Cursor = Cursors.Default
+        DoEvents()
+        Me.C1SizerLight1.Enabled = True
 
         Exit Sub
 initFormERR:

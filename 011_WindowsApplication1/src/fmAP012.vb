@@ -206,12 +206,11 @@ Error_Proc:
         ldDate = DateAdd("m", -1, DateTime.Today)
         txtDateB.Text = FormatFS(ldDate, gCalendar)
 
+Exit_Sub:
+        On Error Resume Next
         Me.Cursor = Cursors.Default
         DoEvents()
         C1SizerLight1.Enabled = True
-
-Exit_Sub:
-        On Error Resume Next
         Exit Sub
 Error_Proc:
         ErrorProc("initForm")
