@@ -492,7 +492,7 @@ Public Class AP215Tests
         OpenForm()
         RunExec()
         mvForm.cmdList.PerformClick()
-        Assert.Contains("|" & Mat("A") & "|KG|", Report())
+        Assert.Contains("|" & Mat("A") & "|KG|35|", Report())
 
         mvForm.fgEdit.Row = GridRow(Mat("A"))
         ' Outside shift mode no per-shift check (and no dialog) comes first.

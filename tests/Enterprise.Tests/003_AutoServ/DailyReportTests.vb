@@ -224,6 +224,7 @@ Public Class DailyReportTests
             Dim lvSheet = New HSSFWorkbook(lf).GetSheetAt(0)
             Assert.Equal(3000, lvSheet.GetRow(4).GetCell(1).NumericCellValue)     ' gross sales
             Assert.Equal(3200, lvSheet.GetRow(7).GetCell(1).NumericCellValue)     ' taxed sales
+            Assert.Equal(2762, lvSheet.GetRow(9).GetCell(1).NumericCellValue)     ' net sales: 2900 less 138 VAT
             Dim lvSlot = Enumerable.Range(10, lvSheet.LastRowNum - 9).Select(Function(r) lvSheet.GetRow(r)).First(Function(r) r?.GetCell(0)?.StringCellValue = msTag)
             Assert.Equal({1100.0, 2.0, 550.0}, {lvSlot.GetCell(1).NumericCellValue, lvSlot.GetCell(2).NumericCellValue, lvSlot.GetCell(3).NumericCellValue})
         End Using
@@ -243,7 +244,10 @@ Public Class DailyReportTests
 
     <Fact>
     Public Sub DayWithoutSalesGivesZeroReports()
+        gvCustApp = "CHEFSCLUB"
         Run("GenDailyHtmlFile", msDay)
+        Assert.False(File.Exists(Path.Combine(App.Path, "DE.xls")))
+        Assert.False(File.Exists(Path.Combine(App.Path, "DE2.xls")))
 
         Dim lsDE As List(Of String) = Rows(Path.Combine(App.Path, "DE.html"))
         Assert.Contains("結帳單數|0", lsDE)

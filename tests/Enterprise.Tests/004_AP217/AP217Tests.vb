@@ -332,7 +332,8 @@ Public Class AP217Tests
     Public Sub PrintOrders_A4PreviewAndReceiptPrinter()
         AddMat("01", "A", "kg", 12.5D, "*6")
         AddMat("02", "B", "box", 20)
-        For Each ls As String() In {({"A", "3", "01", "ra"}), ({"B", "0", "02", "rb"})}
+        ' C is of no material type; the print, by the screen's type, leaves it out.
+        For Each ls As String() In {({"A", "3", "01", "ra"}), ({"B", "0", "02", "rb"}), ({"C", "4", "03", "rc"})}
             goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty, remark) VALUES (" & goFC.QuotDate(DayText(2)) & ", 'N1', " &
                          QuotStr(ls(2)) & ", " & QuotStr(Mat(ls(0))) & ", " & ls(1) & ", " & QuotStr(ls(3)) & ")")
         Next
