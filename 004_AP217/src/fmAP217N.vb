@@ -1756,16 +1756,16 @@ ErrHandler:
     Private Sub cmdSuppID_Click(sender As System.Object, e As System.EventArgs) Handles cmdSuppID.Click
         On Error GoTo ErrHandler
         Dim lsSQL As String
-        Dim lsID2 As String = ""
+        Dim lsSuppName As String = ""
         Dim lsMsg As String = ""
 
         lsSQL = "select Code, Dscp from xxCode"
         lsSQL &= " where codetype = 'SuppID'"
         lsSQL &= " order by Code "
-        If frmCombo.PickSQL(lsSQL, "", lsID2, "", "") = False Then
+        If frmCombo.PickSQL(lsSQL, "", lsSuppName, "", "") = False Then
             GoTo ExitProc
         End If
-        lblSuppID.Text = lsID2
+        lblSuppID.Text = lsSuppName
 
 ExitProc:
         On Error Resume Next

@@ -144,15 +144,16 @@ L1:
 
     Private Sub txtSuppID2_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSuppID2.DoubleClick
         On Error GoTo L1
-        Dim wSQL As String, tCode As String = "", ss As String = ""
+        Dim wSQL As String, tSuppName As String = "", ss As String = ""
 
-        ' Only the Code column is copied into txtSuppID2, not Dscp.
+        ' Only the second column, Dscp, is copied into txtSuppID2: the supplier name that receiving
+        ' stores in MatIO.MatType.
         wSQL = "select Code, Dscp from xxCode"
         wSQL &= " where codetype = 'SuppID'"
         wSQL &= " order by Code "
 
-        If frmCombo.PickSQL(wSQL, "", tCode, "", "") = False Then Exit Sub
-        txtSuppID2.Text = tCode
+        If frmCombo.PickSQL(wSQL, "", tSuppName, "", "") = False Then Exit Sub
+        txtSuppID2.Text = tSuppName
 
         On Error Resume Next
         Exit Sub
@@ -248,7 +249,7 @@ L1:
                 vSQL &= " From Matio "
                 vSQL &= " Where Opdate >= " & goFC.QuotDate(wOPDateB)
                 vSQL &= "   And OPDate <= " & goFC.QuotDate(wOPDateE)
-                ' MatType is compared with the supplier name (Dscp) here.
+                ' MatType is compared with the supplier name (Dscp), which receiving stores there.
                 vSQL &= "   And MatType = " & QuotStr(wSuppName)
                 rsTemp = goFC.Execute(vSQL)
                 ' Reset for each supplier so an earlier supplier's total cannot carry over.
@@ -359,7 +360,7 @@ L1:
             vSQL &= " From Matio "
             vSQL &= " Where Opdate >= " & goFC.QuotDate(wOPDateB)
             vSQL &= "   And OPDate <= " & goFC.QuotDate(wOPDateE)
-            ' MatType is compared with the code in txtSuppID2 here.
+            ' MatType is compared with the supplier name in txtSuppID2 here.
             vSQL &= "   And MatType = " & QuotStr(wSuppID)
             ' Rows come out by date, then document number, then line number within the document.
             vSQL &= " Order By OPDate, MatIONo, RNo "

@@ -12,7 +12,7 @@ Imports AutoServ
 Imports AP303
 
 ''' <summary>
-''' 003_AutoServ, the store's daily reports (issue 13): the cloud report files and their upload,
+''' 003_AutoServ, the store's daily reports: the cloud report files and their upload,
 ''' the status page, the report mail, the mail folder and the AQ uploads, each through the routine
 ''' fmMain's Timer1 runs, on checks the test makes on business days of its own, against an FTP and a
 ''' mail server of the test's own.
