@@ -130,6 +130,15 @@ Public Class AutoServTests
         Assert.True(mvForm.TimerStart.Enabled)
         Assert.Equal(50000, mvForm.TimerStart.Interval)
 
+        ' A database that does not answer: the start says so and can be pressed again.
+        Dim lsCntStr As String = gCntStr
+        gCnt = Nothing
+        gCntStr = Text.RegularExpressions.Regex.Replace(lsCntStr, "Port=\d+", "Port=" & FreePort())
+        mvForm.cmdExec.PerformClick()
+        Assert.Contains("啟動服務:Error Connect", Messages())
+        Assert.True(mvForm.cmdExec.Visible)
+        gCntStr = lsCntStr
+
         mvForm.cmdExec.PerformClick()
         Assert.False(mvForm.TimerStart.Enabled)
         Assert.True(Directory.Exists(StoreFile("upload")))
