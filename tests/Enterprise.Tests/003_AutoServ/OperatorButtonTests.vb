@@ -380,8 +380,8 @@ Public Class OperatorButtonTests
     <Fact>
     Public Sub ITSend_UploadsTheOpenDaysBilledChecksToTheWebAPI()
         moCloud.ApiUBNO = "12345678"
-        moCloud.ApiKey = "K" & msTag
-        AddIni("WebURL=http://127.0.0.1:" & moCloud.Port, "UBNO=12345678", "ApiKey=K" & msTag)
+        moCloud.ApiKey = "K+" & msTag & "/="     ' a key in base64 letters goes through the form body whole
+        AddIni("WebURL=http://127.0.0.1:" & moCloud.Port, "UBNO=12345678", "ApiKey=K+" & msTag & "/=")
         Dim lsDay As String = Today.ToString("yyyy-MM-dd")
         Sql("INSERT INTO ocheck (checkno, checkdate, billtime, orderamt, checkamt) VALUES (@p0, current_date, '12:30:00', 350, 385)", msTag & "1")
         Sql("INSERT INTO ocheck (checkno, checkdate, billtime, orderamt, delmark) VALUES (@p0, current_date, '12:40:00', 99, 'Y')", msTag & "2")
