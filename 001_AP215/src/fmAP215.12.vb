@@ -8,9 +8,9 @@ Partial Public Class fmAP215
     Private Sub cmdList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdList.Click
         On Error GoTo ErrorHandler
         Dim TLInx, strMsg, strTableWidth, strTableTitle
-        Dim prodNo, MaterialNo, UnitNo
+        Dim MatName, MatUnit, InQty
         Dim SCQty As Object
-        Dim MOQty, PurQty, RMCQty, AlterQty, InspectQty
+        Dim SaleQty, SInQty, BBQty, SOutQty, ScrapQty
 
         strMsg = ""
         ' With no saved setting the name is empty. In that case, as with any printer that isn't
@@ -57,20 +57,20 @@ Partial Public Class fmAP215
                 VP.AddFGLine(strMsg)
                 ' Row 0 is the grid header, so data starts at row 1.
                 For TLInx = 1 To fgEdit.Rows - 1
-                    prodNo = fgEdit(TLInx, 1)
-                    MaterialNo = fgEdit(TLInx, 2)
-                    MOQty = fgEdit(TLInx, 9)
+                    MatName = fgEdit(TLInx, FGCOL_MatName)
+                    MatUnit = fgEdit(TLInx, FGCOL_MatUnit)
+                    SaleQty = fgEdit(TLInx, FGCOL_SaleQty)
                     SCQty = fgEdit(TLInx, FGCOL_SCQty)
-                    UnitNo = fgEdit(TLInx, 5)
-                    PurQty = fgEdit(TLInx, 6)
-                    AlterQty = fgEdit(TLInx, 7)
-                    RMCQty = fgEdit(TLInx, 4)
-                    InspectQty = fgEdit(TLInx, 8)
+                    InQty = fgEdit(TLInx, FGCOL_InQty)
+                    SInQty = fgEdit(TLInx, FGCOL_SInQty)
+                    SOutQty = fgEdit(TLInx, FGCOL_SOutQty)
+                    BBQty = fgEdit(TLInx, FGCOL_BBQty)
+                    ScrapQty = fgEdit(TLInx, FGCOL_ScrapQty)
                     ' A row is skipped only when all seven values equal zero. A single non-zero
                     ' value keeps it on the sheet.
                     If chkSkipIdleMat.Checked = True Then
-                        If (RMCQty = 0 And MOQty = 0 And SCQty = 0) Then
-                            If (UnitNo = 0 And PurQty = 0 And AlterQty = 0 And InspectQty = 0) Then
+                        If (BBQty = 0 And SaleQty = 0 And SCQty = 0) Then
+                            If (InQty = 0 And SInQty = 0 And SOutQty = 0 And ScrapQty = 0) Then
                                 ' Jumping to LoopControl rather than Next means DoEvents still
                                 ' runs for skipped rows.
                                 GoTo LoopControl 'continue for
@@ -78,8 +78,8 @@ Partial Public Class fmAP215
                         End If
                     End If
                     strMsg = ""
-                    strMsg = strMsg & prodNo & "#"
-                    strMsg = strMsg & MaterialNo & "#"
+                    strMsg = strMsg & MatName & "#"
+                    strMsg = strMsg & MatUnit & "#"
                     strMsg = strMsg & SCQty & "#"
                     strMsg = strMsg & ";"
                     .AddTable(strTableWidth, strTableTitle, strMsg, Color.Yellow, "", True)
