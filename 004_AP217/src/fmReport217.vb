@@ -274,15 +274,16 @@ L1:
 
         frmPrint.ShowDialog()
 
-        ' Because L1 resumes with Resume Next, execution reaches this point even after an error,
-        ' so the button is shown again.
+        ' L1 resumes here after an error, so no partial report is shown and the button is shown
+        ' again.
+L0:
         On Error Resume Next
         sender.visible = True
 
         Exit Sub
 L1:
         ErrorProc("cmdPrintSupp_Click")
-        Resume Next
+        Resume L0
     End Sub
 
     Private Sub cmdPrintMatIO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrintMatIO.Click
@@ -416,12 +417,13 @@ L1:
 
         frmPrint.ShowDialog()
 
+L0:
         On Error Resume Next
         sender.visible = True
 
         Exit Sub
 L1:
         ErrorProc("fmBK0217_cmdPrintMatIO_Click")
-        Resume Next
+        Resume L0
     End Sub
 End Class
