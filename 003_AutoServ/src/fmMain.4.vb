@@ -307,6 +307,10 @@ L1:
         If IsNothing(gCnt) Then
             If ConnectADO(gCntStr, gCnt, 7) = False Then
                 sMsg = "Error Connect "
+                writeFG(_T("啟動服務", ""), sMsg)
+                gCnt = Nothing
+                cmdExec.Visible = True
+                GoTo LEND
             End If
             sMsgX = "Mode:" & CStr(gCnt.Mode)
             goFC = New FitsConnection(gCnt, gCntStr)
@@ -399,9 +403,8 @@ L1:
         msEMailList = goFC.Param("AP7EMail", "")
         sMR = goFC.Param("AP7EMail2", "")
         If sMR <> "" Then
-            ' The second list is appended as-is, so any separator must already be in the stored
-            ' values.
-            msEMailList = msEMailList & sMR
+            ' The second list is appended after a comma.
+            msEMailList = msEMailList & "," & sMR
         End If
         writeFG("AP7EMail", msEMailList)
 
