@@ -131,12 +131,10 @@ Partial Public Class fmAP215
         chkNoQty0.Checked = False
         ' This box is not restored from the saved settings. It is always unticked and hidden.
         chkNoQty0.Visible = False
-        Me.Cursor = Cursors.Default
-        bmBase.DoEvents()
-        C1SizerLight1.Enabled = True
 InitExit:
         On Error Resume Next
         Me.Cursor = Cursors.Default
+        bmBase.DoEvents()
         C1SizerLight1.Enabled = True
         Exit Sub
 

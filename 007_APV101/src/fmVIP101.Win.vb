@@ -338,7 +338,6 @@ Err_:
 Err_:
         ErrorProc("ExecQuery")
         ' After an error, the function stops here and returns False.
-        ExecQuery = False
         Exit Function
     End Function
 End Class
