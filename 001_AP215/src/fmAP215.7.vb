@@ -136,9 +136,9 @@ Partial Public Class fmAP215
 
                     TabStr = ""
                     TabStr = TabStr & rsTMP!MatName & "" '品名
-                    ' The item number is put in front only when the box is ticked and a number was
-                    ' found.
-                    If Me.chkPrintMatNo.Checked And TMPMatNo <> "" Then
+                    ' With the box ticked the item number is put in front, blank when none was
+                    ' found, so the row keeps the 13 fields of its header.
+                    If Me.chkPrintMatNo.Checked Then
                         TabStr = TMPMatNo & "#" & TabStr '料號
                     End If
                     TabStr = TabStr & "#"

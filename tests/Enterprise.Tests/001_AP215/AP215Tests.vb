@@ -408,6 +408,7 @@ Public Class AP215Tests
         MakeSavedCount()
         Ins("matlist", "mattype", msTag, "matno", msTag & "4", "matname", Mat("D"), "matunit", "KG", "matprice", 42.5D)
         Assert.True(New MATRPT With {.SCDate = msSC, .BBDate = msBB, .SCFlag = "", .MatName = Mat("D"), .InQty = 2.5, .SCQty = 6.8, .AdjustQty = 0.5, .StoreID = msTag}.AddNew(goFC))
+        Assert.True(New MATRPT With {.SCDate = msSC, .BBDate = msBB, .SCFlag = "", .MatName = Mat("E"), .SCQty = 1, .StoreID = msTag}.AddNew(goFC))
         OpenForm()
         RunExec()
         mvForm.chkTM88.Checked = False
@@ -416,6 +417,14 @@ Public Class AP215Tests
         Assert.Contains("盤點期間: " & msBB & " - " & msSC, ls)
         Assert.Contains("|" & Mat("A") & "|20|20|2|1|1|5|33|請補貨(40)|-2|330|", ls)
         Assert.Contains("庫存總金額: 739", ls)
+        ' With item numbers, a material that has none (E is not in the material list) keeps its
+        ' values under their headings.
+        mvForm.chkPrintMatNo.Checked = True
+        mvForm.cmdPrint.PerformClick()
+        ls = Report()
+        Assert.Contains("|" & msTag & "1|" & Mat("A") & "|20|20|2|1|1|5|33|請補貨(40)|-2|330|", ls)
+        Assert.Contains("||" & Mat("E") & "|0|0|0|0|0|0|1||0||", ls)
+        mvForm.chkPrintMatNo.Checked = False
 
         mvForm.chkTM88.Checked = True
         mvForm.cmdPrint.PerformClick()
