@@ -19,6 +19,7 @@ Namespace bkLib
         Private mvCntStr As String = ""
         Private mvDscp As AP303.DBType = AP303.DBType.Unknow
         Private mvSQL As String = ""
+        Private mvTrans As DbTransaction
 
         ''' <summary>The open mode ConnectADO was given (gCnt.Mode).</summary>
         Public Property Mode As Integer
@@ -127,9 +128,28 @@ Namespace bkLib
             If mvDscp = AP303.DBType.Postgres Then psSQL = PgDDL(psSQL)
             Using lc As DbCommand = mvCnt.CreateCommand()
                 lc.CommandText = psSQL
+                lc.Transaction = mvTrans
                 Return Run(lc, piRecAffected)
             End Using
         End Function
+
+        ''' <summary>Starts a transaction: what Execute and ExecParams change stays pending until CommitTrans.</summary>
+        Public Sub BeginTrans()
+            mvTrans = mvCnt.BeginTransaction()
+        End Sub
+
+        Public Sub CommitTrans()
+            Dim lt As DbTransaction = mvTrans
+            mvTrans = Nothing
+            lt.Commit()
+        End Sub
+
+        ''' <summary>Undoes what the open transaction changed; nothing when none is open.</summary>
+        Public Sub RollbackTrans()
+            Dim lt As DbTransaction = mvTrans
+            mvTrans = Nothing
+            If lt IsNot Nothing Then lt.Rollback()
+        End Sub
 
         Private Function IConnection_Execute(Optional ByVal psSQL As String = "", Optional ByRef piRecAffected As Integer = 0) As AP303.IRecordSetBase Implements AP303.IConnection.Execute
             Return Execute(psSQL, piRecAffected)
@@ -151,6 +171,7 @@ Namespace bkLib
             If mvCnt Is Nothing Then Throw New InvalidOperationException("The database connection is not open: " & MaskedCntStr())
             Using lc As DbCommand = mvCnt.CreateCommand()
                 lc.CommandText = psSQL
+                lc.Transaction = mvTrans
                 For i As Integer = 0 To pvValues.Length - 1
                     Dim lp As DbParameter = lc.CreateParameter()
                     lp.ParameterName = "@p" & i

@@ -250,6 +250,8 @@ ErrHandle:
         End Select
         vErrMsg = _T("清除進貨檔", "")
         DisplblMsg(lblMsg, vErrMsg, 0)
+        ' The delete and the inserts are one transaction: a row that fails leaves the stored rows as they were.
+        goFC.BeginTrans()
         goFC.Execute(vSQL, vRecCnt)
         WriteAPLog(App.EXEName, _T("清除進貨檔", ""), _T("清除筆數:", "") & CStr(vRecCnt), Nothing)
         DoEvents()
@@ -310,6 +312,7 @@ ErrHandle:
             End Select
             '============================================
             If Not mMATIO.AddNew(goFC) Then
+                goFC.RollbackTrans()
                 vErrMsg = _T("無法存檔", "")
                 frmMsg.ShowMsg(vErrMsg, "", False)
                 MsgBox(vErrMsg, vbCritical)
@@ -324,12 +327,14 @@ ErrHandle:
 Next_Row:
         Next vRows
         WriteAPLog(App.EXEName, "進貨作業", "寫入資料:" & CStr(vRecCnt), Nothing)
+        goFC.CommitTrans()
         vErrMsg = _T("進貨金額: ", "") & CStr(vTotAmt)
         lblMsg.Text = vErrMsg
         SaveMATIO = True
 Exit_Roution:
 ExitSub:
         On Error Resume Next
+        goFC.RollbackTrans()
         Exit Function
 ErrHandle:
         Call ErrorProc("SaveMATIO")
