@@ -105,8 +105,13 @@ ErrHandler:
                 lsRow &= vbTab & lrs("MatUnit")
                 lsRow &= vbTab & lrs("Remark")
                 lsRow &= vbTab & lrs("Matprice")
-                lsRow &= vbTab & lrs1("MatType")
-                lsRow &= vbTab & lrs1("Remark")
+                ' A material taken off MatList since keeps its row, with its type and list remark blank.
+                If lrs1.EOF Then
+                    lsRow &= vbTab & vbTab
+                Else
+                    lsRow &= vbTab & lrs1("MatType")
+                    lsRow &= vbTab & lrs1("Remark")
+                End If
                 ' Rows arrive ordered by RNo, and the stored value is kept in the hidden FGTMP_RNo
                 ' column.
                 lsRow &= vbTab & lrs("RNo")
@@ -538,7 +543,7 @@ ErrHandler:
 
                 ' The counter advances for every distinct type, including ones already in xxCode.
                 ' A new type's Code is therefore its position in the sorted list; for example, the
-                ' third type gets "003".
+                ' third type gets "003", or the next number that no stored type holds.
                 liC += 1
                 lsMatTypeDscp = lrs("MatType")
                 '---chk 是否已存在
@@ -550,6 +555,9 @@ ErrHandler:
                 End If
                 '
                 lo.CodeType = "MatType"
+                Do While Not goFC.ExecParams("Select Code From xxCode Where CodeType = 'MatType' And Code = @p0", FormatFS(liC, "000")).EOF
+                    liC += 1
+                Loop
                 lo.Code = FormatFS(liC, "000")
                 lo.Dscp = lsMatTypeDscp
                 lo.Remark = ""
@@ -1700,7 +1708,7 @@ ErrHandler:
                 lvOdrNoList &= "," & QuotStr(lvSeq, False)
             End If
         Next
-        ' The leading comma is stripped. With nothing selected, the orderno filter is left out.
+        ' The leading comma is stripped. With nothing selected, every order of the picked date is taken.
         If lvOdrNoList <> "" Then
             lvOdrNoList = Mid(lvOdrNoList, 2)
         End If
@@ -1709,9 +1717,11 @@ ErrHandler:
         lsSQL &= " Where OrderType <> '1' "
         If lvOdrNoList <> "" Then
             lsSQL &= " and orderno in (" & lvOdrNoList & ")"
+        Else
+            lsSQL &= " and orderno in (Select orderno from PO_H Where OrderType <> '1' And shipdate = @p0)"
         End If
         lsSQL &= "   order by OrderNo , ListNo "
-        lrs = goFC.Execute(lsSQL)
+        lrs = goFC.ExecParams(lsSQL, CVDate(lsDate1))
         If lrs.EOF Then
             GoTo ExitProc
         End If

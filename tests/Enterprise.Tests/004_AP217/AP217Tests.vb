@@ -494,6 +494,32 @@ Public Class AP217Tests
     End Sub
 
     <Fact>
+    Public Sub Receiving_ARowThatCannotBeSaved_LeavesTheDaysReceiptsAsTheyWere()
+        AddMat("01", "A", "kg", 10)
+        AddMat("02", "B", "kg", 5)
+        AddIO(0, "01", "A", 2)
+        AddIO(0, "02", "B", 4)
+        For Each ls As String() In {({"A", "3", "01"}), ({"B", "4", "02"})}
+            goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty) VALUES (" & goFC.QuotDate(DayText(0)) & ", " &
+                         QuotStr(mvDay.ToString("yyyyMMdd")) & ", " & QuotStr(ls(2)) & ", " & QuotStr(Mat(ls(0))) & ", " & ls(1) & ")")
+        Next
+        Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+            SetOption(frm.chkMatIOAdd, True)
+            frm.cmdExec.PerformClick()
+            Dim fg As C1FlexGridClassic = frm.fgEdit
+            fg(GridRow(fg, 1, Mat("A")), 4) = 5
+            ' A quantity too large for the table: B's row cannot be written.
+            fg(GridRow(fg, 1, Mat("B")), 4) = 100000000
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            dlg.Answer("MessageBoxForm", Sub(f) f.Close())
+            frm.cmdAddNew.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal({"無法存檔"}, mvMsgs.ToArray())
+            Assert.Equal({"01|2", "02|4"}, Rows("SELECT matno, inqty FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY matno").ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Receiving_ModeM_PicksABatch_ExistingOneOrANewOne()
         AddMat("01", "A", "kg", 10)
         Dim lsBatch As String = mvDay.ToString("yyMMdd") & "-0900"
@@ -735,7 +761,11 @@ Public Class AP217Tests
         For i As Integer = 1 To 32
             AddMat(i.ToString("00"), "N" & i, "kg", 2, If(i = 2, "*BOX=12", ""))
         Next
+        ' The code of the type's place in the sorted list is taken already: the new type gets a code of its own.
+        Dim lsCode As String = Format(CInt(goFC.Execute("SELECT count(DISTINCT mattype) FROM matlist WHERE mattype <= " & QuotStr(mvType))(0)), "000")
+        goFC.Execute("INSERT INTO xxcode (codetype, code, dscp) VALUES ('MatType', " & QuotStr(lsCode) & ", " & QuotStr(mvType & "old") & ")")
         Using frm As fmAP217N = OpenN(), dlg As New Dialogs()
+            Assert.Equal("1", goFC.Execute("SELECT count(*) FROM xxcode WHERE codetype = 'MatType' AND code = (SELECT code FROM xxcode WHERE codetype = 'MatType' AND dscp = " & QuotStr(mvType) & ")")(0))
             Press(frm.pnlDispType, mvType)
             Assert.Equal(30, Shown(frm.pnlDispItem).Length)
             Assert.True(frm.cmdNextPage.Visible)
@@ -796,6 +826,8 @@ Public Class AP217Tests
         AddMat("01", "A", "kg", 10)
         Dim lsBatch0 As String = mvDay.ToString("yyMMdd") & "-001", lsBatch1 As String = mvDay.AddDays(1).ToString("yyMMdd") & "-001"
         AddIO(0, "01", "A", 3, lsBatch0, "廠商1")
+        ' B was taken off the material list after it was received.
+        AddIO(0, "02", "B", 2, lsBatch0, "廠商1")
         AddIO(1, "01", "A", 5, lsBatch1, "廠商1")
         SetSetting("AP7", "KP", "CPrinter", "PDF")
         Using frm As fmAP217N = OpenN(), dlg As New Dialogs()
@@ -804,9 +836,10 @@ Public Class AP217Tests
             Assert.Equal(lsBatch0, frm.txtMatIONo.Text)
             Assert.Equal("廠商1", frm.lblSuppID.Text)
             Assert.Equal("01|入庫|3", GridText(frm.fgTmp, 1, 1, 3, 4))
+            Assert.Equal("02|入庫|2", GridText(frm.fgTmp, 2, 1, 3, 4))
             dlg.Answer(Of AP217.frmVSPBlank)(Sub(f) f.cmdClose.PerformClick())
             frm.cmdPrintSOut.PerformClick()
-            Assert.Equal({"出入庫明細表", "  日期: " & DayText(0), "品名|進貨|轉入|轉出|損耗", Mat("A") & "|3|0|0|0"}, Report().ToArray())
+            Assert.Equal({"出入庫明細表", "  日期: " & DayText(0), "品名|進貨|轉入|轉出|損耗", Mat("A") & "|3|0|0|0", Mat("B") & "|2|0|0|0"}, Report().ToArray())
 
             dlg.Answer(Of AP217.frmDate)(Sub(f) PickDay(f, mvDay.AddDays(1)))
             frm.cmdOPDate.PerformClick()
