@@ -27,6 +27,8 @@ Partial Public Class fmAP215
             vSQL = vSQL & "   and m.MatType = " & QuotStr(txtMatType.Text, False)
             vSQL = vSQL & "  ) "
         End If
+        ' The delete and the inserts are one transaction.
+        goFC.BeginTrans()
         goFC.Execute(vSQL, 0)
 
         Dim mMATRPT As New MATRPT, vS As String
@@ -57,9 +59,9 @@ Partial Public Class fmAP215
             mMATRPT.StkNo = pFG(i, 0)
             mMATRPT.StoreID = gStoreID
 
-            ' A failed insert ends the loop and returns False. Rows already written are not
-            ' removed here.
+            ' A failed insert ends the loop and returns False, with the stored count as it was.
             If mMATRPT.AddNew(goFC) = False Then
+                goFC.RollbackTrans()
                 vS = _T("無法存檔", "")
                 frmMsg.ShowMsg(vS, "", False)
                 Exit Function
@@ -68,9 +70,11 @@ Partial Public Class fmAP215
             DoEvents()
         Next
         pFG.Row = 1
+        goFC.CommitTrans()
         SaveMATRPT = True
 ExitPoint:
         On Error Resume Next
+        goFC.RollbackTrans()
         Exit Function
 ErrHand:
         ErrorProc("SaveMATRPT")

@@ -146,6 +146,8 @@ ErrHand:
             vSQL = vSQL + "  ( Select MatName From MatList Where MatType = " & QuotStr(pvMatType, False) & " ) "
         End If
 
+        ' The delete and the inserts are one transaction: a row that fails leaves the stored rows as they were.
+        goFC.BeginTrans()
         goFC.Execute(vSQL, 0)
         lvOrder = New MATORDER
         llTotalAmount = 0
@@ -184,12 +186,14 @@ ErrHand:
             DoEvents()
         Next liFG
 
+        goFC.CommitTrans()
         SaveMatOrder = True
         lsMsg = _T("訂貨金額: ", "") & CStr(llTotalAmount)
         lblMsg.Text = lsMsg
 
 ExitSub:
         On Error Resume Next
+        goFC.RollbackTrans()
         Exit Function
 
 ErrHand:
@@ -229,6 +233,7 @@ ErrHand:
             vSQL = vSQL + "  ( Select MatName From MatList Where MatType = " & QuotStr(pvMatType, False) & " ) "
         End If
 
+        goFC.BeginTrans()
         goFC.Execute(vSQL, 0)
         lvIO = New MATIO
         ' Unlike SaveMatOrder, every grid row is written here, including zero-quantity rows. Type,
@@ -262,10 +267,12 @@ ErrHand:
             DoEvents()
         Next liFG
 
+        goFC.CommitTrans()
         SaveMATOrder2IO = True
 
 ExitSub:
         On Error Resume Next
+        goFC.RollbackTrans()
         Exit Function
 
 ErrHand:

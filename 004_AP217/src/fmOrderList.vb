@@ -159,12 +159,14 @@ ErrorHandler:
 
         ' The delete runs before any insert, so confirming again replaces that day's receipts
         ' instead of adding duplicates. In modes "Y", "M" and "S" only the records of the key
-        ' written below (shift or batch) are removed. Otherwise the whole day is removed.
+        ' written below (shift or batch) are removed. Otherwise the whole day is removed. The
+        ' delete and the inserts are one transaction.
         vSQL = "Delete from matio "
         vSQL = vSQL & " Where OPDate = " & goFC.QuotDate(tmpOPDate)
         If mvShiftMatRpt = "Y" Or mvShiftMatRpt = "M" Or mvShiftMatRpt = "S" Then
             vSQL = vSQL & " And mationo = " & QuotStr(tmpMatIONo)
         End If
+        goFC.BeginTrans()
         Call goFC.Execute(vSQL)
 
         '--- 新增物料收發記錄檔 ---
@@ -198,13 +200,14 @@ ErrorHandler:
             uMatIO.Remark = ""
 
             uMatIO.StoreID = gStoreID
-            ' Stops at the first failed insert. Rows already added stay.
+            ' Stops at the first failed insert, and the day's receipts stay as they were.
             If uMatIO.AddNew(goFC) = False Then
                 tmpMsg = "uMatIO.AddNew"
                 Call frmMsg.ShowMsg(tmpMsg)
                 GoTo ErrorExit
             End If
         Next
+        goFC.CommitTrans()
 
         tmpMsg = _T("轉入配送資料完成")
         Call frmMsg.ShowMsg(tmpMsg)
@@ -213,6 +216,7 @@ ErrorHandler:
         Me.DialogResult = DialogResult.OK
 ErrorExit:
         On Error Resume Next
+        goFC.RollbackTrans()
         Me.Enabled = True
         Exit Sub
 ErrorHandler:

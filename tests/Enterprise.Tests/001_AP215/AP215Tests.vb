@@ -364,6 +364,20 @@ Public Class AP215Tests
             Assert.Contains(Mat("A"), File.ReadAllText(lsFile))
             Assert.True(File.Exists(Path.Combine(lsBak, lsDD)))
             File.Delete(lsFile)
+
+            ' A count too large for the table: the save fails and the saved count stays as it was.
+            RunExec()
+            mvForm.fgEdit(GridRow(Mat("A")), 10) = 100000000
+            Using dlg As New Dialogs()
+                Dim lsMsg As String = ""
+                dlg.Answer(Of frmMsg)(Sub(f)
+                                          lsMsg = f.lblText.Text
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+                mvForm.cmdAddNew.PerformClick()
+                Assert.Equal("無法存檔", lsMsg)
+            End Using
+            Assert.Equal({"35.0000"}, Query("SELECT scqty FROM matrpt WHERE matname = @p0 AND scdate = @p1", Mat("A"), mdBase.AddDays(4)).Select(Function(r) r(0)).ToArray())
         Finally
             lvRestore()
         End Try

@@ -494,21 +494,23 @@ Public Class AP217Tests
     End Sub
 
     <Fact>
-    Public Sub Receiving_ARowThatCannotBeSaved_LeavesTheDaysReceiptsAsTheyWere()
+    Public Sub Saves_ARowThatCannotBeWritten_LeaveTheStoredRowsAsTheyWere()
         AddMat("01", "A", "kg", 10)
         AddMat("02", "B", "kg", 5)
         AddIO(0, "01", "A", 2)
         AddIO(0, "02", "B", 4)
-        For Each ls As String() In {({"A", "3", "01"}), ({"B", "4", "02"})}
-            goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty) VALUES (" & goFC.QuotDate(DayText(0)) & ", " &
-                         QuotStr(mvDay.ToString("yyyyMMdd")) & ", " & QuotStr(ls(2)) & ", " & QuotStr(Mat(ls(0))) & ", " & ls(1) & ")")
+        For Each liDay As Integer In {0, 2}
+            For Each ls As String() In {({"A", "3", "01"}), ({"B", "4", "02"})}
+                goFC.Execute("INSERT INTO matorder (orderdate, orderno, matno, matname, qty) VALUES (" & goFC.QuotDate(DayText(liDay)) & ", " &
+                             QuotStr(mvDay.ToString("yyyyMMdd")) & ", " & QuotStr(ls(2)) & ", " & QuotStr(Mat(ls(0))) & ", " & ls(1) & ")")
+            Next
         Next
         Using frm As fmMain = OpenMain(), dlg As New Dialogs()
+            ' Receiving: a quantity too large for the table, so B's row cannot be written.
             SetOption(frm.chkMatIOAdd, True)
             frm.cmdExec.PerformClick()
             Dim fg As C1FlexGridClassic = frm.fgEdit
             fg(GridRow(fg, 1, Mat("A")), 4) = 5
-            ' A quantity too large for the table: B's row cannot be written.
             fg(GridRow(fg, 1, Mat("B")), 4) = 100000000
             dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
             dlg.Answer("MessageBoxForm", Sub(f) f.Close())
@@ -516,6 +518,19 @@ Public Class AP217Tests
             Assert.Equal(0, dlg.Pending)
             Assert.Equal({"無法存檔"}, mvMsgs.ToArray())
             Assert.Equal({"01|2", "02|4"}, Rows("SELECT matno, inqty FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY matno").ToArray())
+
+            ' Ordering, the same.
+            frm.TabPage.SelectedIndex = 0
+            frm.txtOrderDate.Text = DayText(2)
+            frm.cmdOrder.PerformClick()
+            fg = frm.fgOrder
+            fg(GridRow(fg, 1, Mat("A")), 5) = 5
+            fg(GridRow(fg, 1, Mat("B")), 5) = 100000000
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdSaveOrder.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal({"無法存檔", "無法存檔"}, mvMsgs.ToArray())
+            Assert.Equal({"01|3", "02|4"}, Rows("SELECT matno, qty FROM matorder WHERE orderdate = " & goFC.QuotDate(DayText(2)) & " ORDER BY matno").ToArray())
         End Using
     End Sub
 
@@ -705,6 +720,20 @@ Public Class AP217Tests
             dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
             frm.cmdFTPgetMO.PerformClick()
             Assert.Equal(0, dlg.Pending)
+            Assert.Equal({"A1|3", "B2|2"}, Rows("SELECT mationo, inqty FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo").ToArray())
+
+            ' A quantity too large for the table: the shift's receipts stay as they were.
+            dlg.Answer(Of AP217.fmOrderList)(Sub(f) f.BeginInvoke(Sub()
+                                                                      f.fgList.Row = 1
+                                                                      f.cmdFixQty.PerformClick()
+                                                                      f.cmdOK.PerformClick()
+                                                                      f.cmdCancel.PerformClick()
+                                                                  End Sub))
+            dlg.Answer(Of AP217.frmNumKey)(Sub(f) Key(f, "100000000"))
+            dlg.Answer(Of AP217.frmMsg)(AddressOf Msg)
+            frm.cmdFTPgetMO.PerformClick()
+            Assert.Equal(0, dlg.Pending)
+            Assert.Equal("uMatIO.AddNew", mvMsgs.Last())
             Assert.Equal({"A1|3", "B2|2"}, Rows("SELECT mationo, inqty FROM matio WHERE opdate = " & goFC.QuotDate(DayText(0)) & " ORDER BY mationo").ToArray())
         End Using
     End Sub
